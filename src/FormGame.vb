@@ -1789,6 +1789,20 @@ LaLa2:
             Threading.Thread.Sleep(50) '延时50毫秒
         Loop
     End Sub
+    Private Sub FormGame_MouseDown(sender As Object, e As MouseEventArgs)
+        MousePressPoint = e.Location
+        offset = New Point(xi, yi)
+    End Sub
+    Private Sub FormGame_MouseMove(sender As Object, e As MouseEventArgs)
+        If e.Button <> MouseButtons.Left Then Exit Sub
+        dx = offset.X + e.X - MousePressPoint.X
+        dy = offset.Y + e.Y - MousePressPoint.Y
+        If CxFs = "成语接龙" Then
+            x0 = dx : y0 = dy
+        ElseIf CxFs = "音乐词展" Then
+            xMove = dx : yMove = dy
+        End If
+    End Sub
     Private Sub FormGame_MouseUp(sender As Object, e As MouseEventArgs) Handles Me.MouseUp
         If CxFs = "成语接龙" Then
             xi = dx
