@@ -291,7 +291,7 @@ Module ModFunction
     End Function
 
     ''' <summary>
-    ''' 加密解密字符：mode 1 加密，2 解密。每个汉字单独换成码字，其他字符不变，长度不变
+    ''' 加密解密字符：mode 1 加密，2 解密。每个常用汉字单独换成码字，其他字符不变，长度不变
     ''' </summary>
     Public Function DcJmJmZf(ByVal s As Object, ByVal mode As Integer, ByVal key As String) As String
         If s Is Nothing OrElse IsDBNull(s) Then Return ""
@@ -359,7 +359,7 @@ Module ModFunction
 
     ''' <summary>
     ''' 按密码生成的码表：(0) 加密表，(1) 解密表，各 65536 项。
-    ''' 汉字 4E00-9FFF 换成另一字母表（扩展A 3400-4DBF、韩文音节 AC00-D7A3、私用区 E000-F8FF）中的字，二者不相交
+    ''' GB2312 中的汉字换成韩文音节（AC00-D7A3）中的字，二者不相交，码字按字排序时仍各自成组
     ''' </summary>
     Private Function GetCodeTable(ByVal key As String) As Char()()
         If key Is Nothing Then key = ""
@@ -370,19 +370,24 @@ Module ModFunction
             For i As Integer = 0 To 65535
                 enc(i) = ChrW(i) : dec(i) = ChrW(i)
             Next
+            Dim gb As Encoding = Encoding.GetEncoding("gb2312")
+            Dim plain As New List(Of Char)
+            For hi As Integer = &HB0 To &HF7
+                For lo As Integer = &HA1 To &HFE
+                    Dim c As Char = gb.GetChars(New Byte() {CByte(hi), CByte(lo)})(0)
+                    If IsHz(c) Then plain.Add(c)
+                Next
+            Next
             Dim codes As New List(Of Integer)
-            For i As Integer = &H3400 To &H4DBF : codes.Add(i) : Next
             For i As Integer = &HAC00 To &HD7A3 : codes.Add(i) : Next
-            For i As Integer = &HE000 To &HF8FF : codes.Add(i) : Next
             Dim state As UInteger = Fnv(key) Or 1UI
             For i As Integer = codes.Count - 1 To 1 Step -1
                 state = NextState(state)
                 Dim j As Integer = CInt(state Mod CUInt(i + 1))
                 Dim x As Integer = codes(i) : codes(i) = codes(j) : codes(j) = x
             Next
-            For p As Integer = &H4E00 To &H9FFF
-                Dim c As Integer = codes(p - &H4E00)
-                enc(p) = ChrW(c) : dec(c) = ChrW(p)
+            For p As Integer = 0 To plain.Count - 1
+                enc(AscW(plain(p))) = ChrW(codes(p)) : dec(codes(p)) = plain(p)
             Next
             t = New Char()() {enc, dec}
             CodeTables(key) = t

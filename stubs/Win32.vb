@@ -51,6 +51,8 @@ Public Class API
         If screen Is Nothing Then
             Dim b As Rectangle = System.Windows.Forms.Screen.PrimaryScreen.Bounds
             screen = Graphics.FromImage(New Bitmap(Math.Max(1, b.Width), Math.Max(1, b.Height)))
+            ' The caller never releases the DC, so this Graphics stays busy: it is kept for the whole run.
+            GC.SuppressFinalize(screen)
         End If
         Return screen.GetHdc()
     End Function

@@ -1,0 +1,86 @@
+' Stand-in for the web sites the program reads (its own update site, image hosts, Baidu pages, music and lyric hosts).
+' An HTTP proxy on 127.0.0.1: a request for http://<host>/<path> is answered with the file www/<host>/<path> beside this
+' program, 404 for anything else and always for the licence part (telvivik/zcyh/). Usage: Site.exe <port> [<www folder>]
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Threading
+
+Module Site
+    Private root As String
+
+    Sub Main(ByVal args() As String)
+        Dim port As Integer = If(args.Length > 0, CInt(args(0)), 8631)
+        root = If(args.Length > 1, args(1), Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "www"))
+        Dim listener As New TcpListener(IPAddress.Loopback, port)
+        listener.Start()
+        Console.WriteLine("site stand-in on 127.0.0.1:" & port & " serving " & root)
+        Do
+            Dim client As TcpClient = listener.AcceptTcpClient()
+            Dim t As New Thread(Sub() Serve(client))
+            t.IsBackground = True
+            t.Start()
+        Loop
+    End Sub
+
+    Private Sub Serve(ByVal client As TcpClient)
+        Try
+            Using client
+                Dim stream As NetworkStream = client.GetStream()
+                Dim request As String = ReadLine(stream)
+                While ReadLine(stream) <> ""
+                End While
+                Dim parts() As String = request.Split(" "c)
+                Dim body() As Byte = Nothing, type As String = "text/plain"
+                If parts.Length >= 2 AndAlso (parts(0) = "GET" OrElse parts(0) = "HEAD") Then body = Answer(parts(1), type)
+                Dim head As String
+                If body Is Nothing Then
+                    body = Encoding.UTF8.GetBytes("404 Not Found")
+                    head = "HTTP/1.1 404 Not Found"
+                Else
+                    head = "HTTP/1.1 200 OK"
+                End If
+                head &= vbCrLf & "Content-Type: " & type & vbCrLf & "Content-Length: " & body.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf
+                Dim h() As Byte = Encoding.ASCII.GetBytes(head)
+                stream.Write(h, 0, h.Length)
+                If parts(0) <> "HEAD" Then stream.Write(body, 0, body.Length)
+                Console.WriteLine(head.Split(ControlChars.Cr)(0) & " " & request)
+            End Using
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ''' <summary>The bytes for an absolute http URL, or Nothing for 404.</summary>
+    Private Function Answer(ByVal url As String, ByRef type As String) As Byte()
+        Dim u As Uri = Nothing
+        If Not Uri.TryCreate(url, UriKind.Absolute, u) OrElse u.Scheme <> "http" Then Return Nothing
+        Dim p As String = Uri.UnescapeDataString(u.AbsolutePath).Replace("\", "/").TrimStart("/"c)
+        If p.ToLower.StartsWith("telvivik/zcyh/") Then Return Nothing
+        If p.Contains("..") Then Return Nothing
+        Dim file As String = Path.Combine(Path.Combine(root, u.Host.ToLower), p)
+        If p = "" OrElse Directory.Exists(file) Then file = Path.Combine(file, "index.htm")
+        If Not IO.File.Exists(file) Then Return Nothing
+        type = TypeOf_(file)
+        Return IO.File.ReadAllBytes(file)
+    End Function
+
+    Private Function TypeOf_(ByVal file As String) As String
+        Select Case Path.GetExtension(file).ToLower
+            Case ".htm", ".html" : Return "text/html; charset=utf-8"
+            Case ".jpg", ".jpeg" : Return "image/jpeg"
+            Case ".gif" : Return "image/gif"
+            Case ".png" : Return "image/png"
+            Case ".txt" : Return "text/plain"
+            Case Else : Return "application/octet-stream"
+        End Select
+    End Function
+
+    Private Function ReadLine(ByVal s As Stream) As String
+        Dim sb As New StringBuilder
+        Do
+            Dim b As Integer = s.ReadByte()
+            If b < 0 OrElse b = 10 Then Exit Do
+            If b <> 13 Then sb.Append(ChrW(b))
+        Loop
+        Return sb.ToString
+    End Function
+End Module

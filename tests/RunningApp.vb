@@ -1,0 +1,78 @@
+Imports System.Threading
+Imports telvivik
+
+''' <summary>
+''' The program started in this process as Sub main starts it (once, in a fresh copy of its run folder), and the helpers
+''' the tests use to let its windows run.
+''' </summary>
+Public Module RunningApp
+    Private started As Boolean
+
+    ''' <summary>A fresh run folder: the built program, its data and the empty folders, as the build leaves them.</summary>
+    Public Function NewRunFolder() As String
+        Dim src As String = Path.GetDirectoryName(GetType(RunningApp).Assembly.Location) & "/"
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "telvivik-run-" & Guid.NewGuid.ToString("N"))
+        For Each sub_ As String In {"data", "pic", "tempImg", "image", "myImage"}
+            Directory.CreateDirectory(Path.Combine(dir, sub_))
+        Next
+        For Each f As String In Directory.GetFiles(src, "*", SearchOption.AllDirectories)
+            Dim rel As String = f.Substring(src.Length).TrimStart("/"c)
+            If rel.StartsWith("data/") OrElse rel.StartsWith("pic/") OrElse Not rel.Contains("/") Then
+                File.Copy(f, Path.Combine(dir, rel), True)
+            End If
+        Next
+        Return dir
+    End Function
+
+    ''' <summary>Sub main's start (network check, cursor, display mode), then the splash FormMain, up to the main window.</summary>
+    Public Sub Start()
+        If started Then Return
+        started = True
+        Dim dir As String = NewRunFolder()
+        Directory.SetCurrentDirectory(dir)
+        SCREEN_W = Screen.PrimaryScreen.Bounds.Width
+        SCREEN_H = Screen.PrimaryScreen.WorkingArea.Height
+        DirPath = Directory.GetCurrentDirectory & "\"
+        SjkLsWjj = DirPath
+        BackMoveWay = BackMoveWayLb.原地不动
+        ForeMoveWay = BackMoveWayLb.原地不动
+        PartName = PartWay.粒子
+        NetLinkYN = NetLinked()
+        DhGb = LoadCursorFromFile(DirPath & "pic\gb0.ani")
+        DmtmsYN = ReadXml(DirPath & "data\config.xml", "是否多媒体", "title")
+        Word.ID = -1
+        SjBackImg = Global.telvivik.My.Resources.Resources.telvivikFm0
+        BackImg = SjBackImg
+        BackImg0 = BackImg
+        Dim splash As New FormMain
+        splash.Show()
+        Pump(Function() MeNet.Visible AndAlso MeNet.Text.EndsWith("试用版"), 60)
+    End Sub
+
+    ''' <summary>Runs the windows' messages until the condition holds; False when the time runs out first.</summary>
+    Public Function Pump(ByVal condition As Func(Of Boolean), ByVal seconds As Double) As Boolean
+        Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
+        Do
+            Application.DoEvents()
+            If condition() Then Return True
+            Thread.Sleep(20)
+        Loop While DateTime.Now < until
+        Return False
+    End Function
+
+    ''' <summary>Runs a modal dialog's opener; the action sees each form that opens on top and may close it.</summary>
+    Public Sub WhileModal(ByVal opener As Action, ByVal onForm As Action(Of Form))
+        Dim t As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
+                                   If f.Modal Then onForm(f)
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            opener()
+        Finally
+            t.Stop()
+        End Try
+    End Sub
+End Module

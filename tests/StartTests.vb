@@ -1,0 +1,74 @@
+Imports Mono.Data.Sqlite
+Imports telvivik
+
+''' <summary>Start-up: the splash, the site's version and key, the main window, the about box, exit, one copy only, updates.</summary>
+Public Class StartTests
+    <Fact>
+    Public Sub StartReadsTheSiteAndShowsTheMainWindow()
+        Start()
+        Assert.Equal("清词丽句 V3.0 - 试用版", MeNet.Text)
+        Assert.Equal("FILE_PASSWORD", YSMM)
+        Assert.Equal(16, MeNet.TreeView1.Nodes.Count)
+        Assert.Equal("音码", MeNet.TreeView1.Nodes(0).Text)
+        Assert.True(MeNet.TreeView1.Enabled)
+        Assert.True(MeGame.Visible)
+        Assert.True(File.Exists(DirPath & "data/fyzb.db") AndAlso File.Exists(DirPath & "data/ckdz.db"))
+    End Sub
+
+    <Fact>
+    Public Sub AboutOpensTheAboutBox()
+        Start()
+        Dim shown As String = Nothing
+        WhileModal(Sub() MeNet.mnuAbout.PerformClick(), Sub(f)
+                                                             shown = f.Text
+                                                             f.Close()
+                                                         End Sub)
+        Assert.Equal("关于清词丽句", shown)
+        Assert.Equal("3.0", BdBbh)
+    End Sub
+
+    <Fact>
+    Public Sub ASecondCopyIsRefusedAndExitEndsTheFirst()
+        Using first As New AppProcess()
+            Dim main As String = first.WaitWindow("清词丽句 V3.0", 90)
+            Assert.NotNull(main)
+            Using second As New AppProcess(first.Folder)
+                Assert.NotNull(second.WaitWindow("禁止运行", 30))
+                AppProcess.Xdotool("key Return")
+                Assert.True(second.Proc.WaitForExit(15000))
+            End Using
+            Assert.False(first.Proc.HasExited)
+            AppProcess.Xdotool("mousemove --window " & main & " 28 13 click 1")
+            Threading.Thread.Sleep(1000)
+            AppProcess.Xdotool("mousemove --window " & main & " 63 162 click 1")
+            Assert.True(first.Proc.WaitForExit(15000))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnOlderDatabaseLabelTakesTheUpdatePackage()
+        Dim folder As String = NewRunFolder()
+        Dim config As String = Path.Combine(folder, "data", "config.xml")
+        ModifyXml(config, "数据库标签", "title", "4")
+        ModifyXml(config, "版本号", "title", "2.0")
+        File.Delete(Path.Combine(folder, "data", "hzck.db"))
+        Using app As New AppProcess(folder)
+            For answer As Integer = 1 To 3   '升级程序？是 → 升级程序丢失 → 更新数据库？是
+                Assert.NotNull(app.WaitWindow("友情提示", 60))
+                AppProcess.Xdotool("key Return")
+                Threading.Thread.Sleep(1500)
+            Next
+            Assert.NotNull(app.WaitWindow("清词丽句 V3.0", 90))
+        End Using
+        Assert.Equal("5", ReadXml(config, "数据库标签", "title"))
+        Assert.Equal("3.0", ReadXml(config, "游戏级别", "title"))
+        Assert.False(File.Exists(Path.Combine(folder, "data", "kysb.rar")))
+        Assert.True(JmjmFile(Path.Combine(folder, "data", "hzck.db"), "FILE_PASSWORD", "out"))
+        Using c As New SqliteConnection("Data Source=" & Path.Combine(folder, "data", "hzckme.db"))
+            c.Open()
+            Using cmd As New SqliteCommand("select count(*) from hzck", c)
+                Assert.True(CLng(cmd.ExecuteScalar()) > 100)
+            End Using
+        End Using
+    End Sub
+End Class
