@@ -491,8 +491,8 @@ Partial Public Class FormNet
         y = DataGridView1.CurrentCell.ColumnIndex
         ' The grid shows two words per row, so cell (row, column) is WordInfor row row*2+column.
         ' Row 3, column 1 is row 7.
-        zf = WordInfor(x * 2 + y, 8)
-        jb = WordInfor(x * 2 + y, 9)
+        zf = WordInfor(x + y, 8)
+        jb = WordInfor(x + y, 9)
         If zf = vbNullString Then
             mnuText.Text = "没有查到数据！"
             Exit Sub
@@ -582,8 +582,8 @@ Partial Public Class FormNet
             x = DataGridView1.CurrentCell.ColumnIndex
             ' Here y is the grid row and x the column, the reverse of labelJyc_Click. The index is
             ' still row*2+column.
-            zf = WordInfor(y * 2 + x, 8)
-            z = WordInfor(y * 2 + x, 9)
+            zf = WordInfor(y + x, 8)
+            z = WordInfor(y + x, 9)
             If zf <> vbNullString Then
                 zf = Replace(zf, "'", "''")
                 ' Antonyms mirror JB around 3: 1 pairs with 5, 2 with 4, and 3 with itself.

@@ -39,6 +39,8 @@ Partial Public Class FormNet
         fill_treeleaf(New String() {"音码", "记录号", "词目", "词义", "字数", "句子", "叠字", "结构", "词性", "分类", "趣味", "英语", "收藏本", "娱乐", "词展", "音乐词展"}, 0)
         treePath = New String() {""}
         '图片关键字索引
+        AddHandler TreeView1.AfterSelect, AddressOf TreeView1_AfterSelect
+        AddHandler DataGridView1.CellClick, AddressOf DataGridView1_CellClick
         ReadImgToArray()
         If DmtmsYN = "DMT" AndAlso ImgPathList.Count < 10 Then
             CxFs = "开始"
@@ -77,6 +79,215 @@ Partial Public Class FormNet
         Catch ex As Exception
         End Try
         End
+    End Sub
+
+    ''' <summary>
+    ''' 各节点的子节点，键为节点的 FullPath
+    ''' </summary>
+    Private Shared ReadOnly TreeLeaves As New Dictionary(Of String, String()) From {
+        {"词目", {"任意个字", "第一个字", "第二个字", "第三个字", "第四个字", "最后一字", "包含某字", "第一二字", "第一三字", "第一四字", "第二三字", "第二四字", "第三四字"}},
+        {"字数", {"1字", "2字", "3字", "4字", "5字", "6字", "7字", "8字", "9字", "10字", "11字以上"}},
+        {"句子", {"8字句", "10字句", "14字句", "18字以上"}},
+        {"叠字", {"AA", "ABB", "AAB", "AABC", "ABAC", "ABCA", "ABBC", "ABCB", "ABCC", "AABB"}},
+        {"结构", {"并列式", "偏正式", "主谓式", "动宾式", "补充式", "连动式", "单纯式", "复句"}},
+        {"词性", {"名词", "动词", "形容词", "副词", "成语", "句子"}},
+        {"趣味", {"动物类", "植物类", "数字类", "人体类"}},
+        {"趣味\动物类", {"走兽类", "飞禽类", "昆虫类", "爬游类"}},
+        {"趣味\植物类", {"树木", "花草", "根叶果"}},
+        {"趣味\数字类", {"零无半少空倍多", "一单只孤独", "二两三四五", "六七八九十", "百千万亿多"}},
+        {"趣味\人体类", {"头部", "四肢", "躯体"}}}
+
+    ''' <summary>
+    ''' 选择树节点：确定查询方式 CxFs 和 treePath，载入子节点，开始浏览或等待输入
+    ''' </summary>
+    Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As TreeViewEventArgs)
+        Dim node As TreeNode = e.Node
+        mnuScbPj.Checked = False
+        treePath = node.FullPath.Split("\"c)
+        Dim lvl As Byte = NodeLevel(node)
+        Dim fs As String = treePath(0)
+        If fs <> CxFs Then
+            AutoSaveCmpz()
+            FormGame.ylYN = False
+            ComBox.Visible = False
+            DrawSpaceGrid(30, False)
+        End If
+        CxFs = fs
+        If TreeLeaves.ContainsKey(node.FullPath) Then
+            fill_treeleaf(TreeLeaves(node.FullPath), lvl)
+            node.Expand()
+        End If
+        Select Case CxFs
+            Case "音码"
+                If lvl = 1 Then LoadPyList() : node.Expand() Else GetHyck("音码", node.Text)
+            Case "记录号"
+                GetFocus("请输入记录号！")
+            Case "词义"
+                GetFocus("请输入词义中的文字！")
+            Case "词目"
+                If lvl = 1 Then CloseFocus() Else GetFocus("请输入要查的字！")
+            Case "字数", "句子", "叠字", "结构", "词性"
+                CloseFocus()
+                If lvl > 1 Then GetHyck(treePath(0), node.Text)
+            Case "趣味"
+                CloseFocus()
+                If lvl > 2 Then GetHyck(treePath(1), treePath(2))
+            Case "分类"
+                CloseFocus()
+                GetHyck("分类", node.Text)
+            Case "收藏本"
+                CloseFocus()
+                Dim lines() As String = Nothing
+                If ReadFileToArray(DirPath & "data\scb.txt", lines) Then
+                    ReDim WordInfor(lines.Length - 1, 0)
+                    For i As Integer = 0 To lines.Length - 1
+                        WordInfor(i, 0) = lines(i)
+                    Next
+                    DrawSpaceGrid(lines.Length - 1, False)
+                    WriteChToGrid(0, CShort(lines.Length), Nothing)
+                    mnuText.Text = "收藏本记录数：" & lines.Length
+                Else
+                    mnuText.Text = "收藏本文件受损！"
+                End If
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' 单击表格中的词句：显示它
+    ''' </summary>
+    Private Sub DataGridView1_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
+        If e.RowIndex < 0 OrElse WordInfor Is Nothing Then Exit Sub
+        Dim v As Object = DataGridView1.Rows(e.RowIndex).Cells(0).Value
+        If v Is Nothing OrElse CStr(v) = "" Then Exit Sub
+        mnuScbPj.Checked = False
+        Select Case CxFs
+            Case "收藏本"
+                ShowWord(CStr(v), "", "")
+            Case "音码", "记录号", "词目", "词义", "字数", "句子", "叠字", "结构", "词性", "趣味"
+                AutoSaveCmpz()
+                DataGridView1.Enabled = False
+                Dim n As Integer = e.RowIndex
+                Word.ID = CInt(WordInfor(n, 0))
+                Dim cy As String = ""
+                Dim tif As String = DirPath & "image\" & Word.ID & ".tif"
+                If File.Exists(tif) Then
+                    Dim cyhs As Integer
+                    TextLockYN = True
+                    GetCmdForXml(tif, cyhs)
+                    cy = Word.cy
+                    If DmtmsYN = "DMT" Then GetTpForXml(tif)
+                Else
+                    mnuDele.Enabled = False
+                    If DataSeek(DirPath & "data\hfck.mdb", "hfck", "select CY from hfck where (ID = ?)", Word.ID) Then cy = MdbRow(0).ToString
+                    If DmtmsYN = "DMT" Then
+                        If AutoPartYN Then GetZwPart()
+                        If AutoSeekYN Then GetYlBackImg()
+                    End If
+                End If
+                ShowWord(DcJmJmZf(WordInfor(n, 2), 2, YSMM), WordInfor(n, 1), cy)
+                LabelJy.Enabled = True
+                LabelFy.Enabled = True
+                LabelWj.Enabled = True
+                LabelSt.Enabled = Not AutoSeekYN
+                mnuCqbj.Enabled = DmtmsYN = "DMT"
+                DataGridView1.Enabled = True
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' 把词目、音码和解释交给多媒体窗口（纯文本模式下写入文本框）
+    ''' </summary>
+    Private Sub ShowWord(ByVal cm As String, ByVal py As String, ByVal cy As String)
+        TextLockYN = True
+        Word.cm = cm
+        Word.py = py
+        Word.cy = cy
+        Word.size = GetWordSize(cm, New Font("黑体", 14))
+        Dim cySize As SizeF = GetWordSize(cy, New Font("宋体", 13, FontStyle.Bold))
+        Word.cyheight = CInt(cySize.Height * (1 + Int(cySize.Width / Math.Max(100, MeGame.DisplayRectangle.Width - 40))))
+        If DmtmsYN = "DMT" Then
+            MeGame.WebBrowser1.Visible = False
+            TextLockYN = False
+        Else
+            RichTextBox1.Text = cm & "  " & py & vbCrLf & cy
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' 转存：把当前的查询结果（解密后的词目）一行一个存到用户选定的文本文件
+    ''' </summary>
+    Private Sub mnuSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSave.Click
+        Dim dlg As New SaveFileDialog With {.Filter = "文本文件|*.txt", .FileName = CxFs & ".txt"}
+        If dlg.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
+        Dim sb As New System.Text.StringBuilder
+        For i As Integer = 0 To UBound(WordInfor, 1)
+            If CxFs = "英语" OrElse CxFs = "收藏本" Then
+                sb.AppendLine(WordInfor(i, 0))
+            Else
+                sb.AppendLine(DcJmJmZf(WordInfor(i, 2), 2, YSMM))
+            End If
+        Next
+        File.WriteAllText(dlg.FileName, sb.ToString, System.Text.Encoding.Default)
+        mnuText.Text = "转存成功！"
+    End Sub
+
+    ''' <summary>
+    ''' 收藏本编辑：在文本框中编辑收藏本，改动随时写回文件
+    ''' </summary>
+    Private Sub mnuScbPj_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuScbPj.Click
+        If mnuScbPj.Checked Then
+            mnuScbPj.Checked = False
+            Panel_up.Height = If(DmtmsYN = "DMT", 70, 180)
+            Exit Sub
+        End If
+        Dim scbFile As String = DirPath & If(CxFs = "英语", "data\scbEng.txt", "data\scb.txt")
+        If Not File.Exists(scbFile) Then
+            mnuText.Text = "收藏本文件受损！"
+            Exit Sub
+        End If
+        RichTextBox1.Text = File.ReadAllText(scbFile, System.Text.Encoding.Default)
+        RichTextBox1.Tag = scbFile
+        mnuScbPj.Checked = True
+        Panel_up.Height = 180
+        RichTextBox1.Focus()
+    End Sub
+
+    Private Sub RichTextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.TextChanged
+        If mnuScbPj.Checked Then
+            File.WriteAllText(CStr(RichTextBox1.Tag), RichTextBox1.Text, System.Text.Encoding.Default)
+        End If
+    End Sub
+
+    Private Sub RichTextBox1_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles RichTextBox1.MouseMove
+        RichTextBox1.Focus()
+    End Sub
+
+    Private Sub mnuText_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuText.TextChanged
+        Dim s As String = Trim(mnuText.Text)
+        LabSeek.Enabled = mnuText.Enabled AndAlso s <> "" AndAlso InStr(s, "记录数") = 0 AndAlso InStr(s, "！") = 0 AndAlso InStr(s, "!") = 0
+    End Sub
+
+    Private Sub TreeView1_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TreeView1.MouseEnter
+        sender.BackColor = Color.SkyBlue
+    End Sub
+
+    Private Sub TreeView1_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TreeView1.MouseLeave
+        sender.BackColor = Color.FromArgb(255, 69, 77, 94)
+    End Sub
+
+    ''' <summary>
+    ''' 搜图：为当前词目搜一张网络背景图
+    ''' </summary>
+    Private Sub LabelSt_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelSt.Click
+        If DmtmsYN <> "DMT" OrElse Word.cm = Nothing Then Exit Sub
+        If NetLinkYN = False Then
+            mnuText.Text = "当前网络有问题！"
+            Exit Sub
+        End If
+        If SeekImgRun = False Then
+            Dim th As New Thread(AddressOf SeekImage)
+            th.Start()
+        End If
     End Sub
 
     Private Sub mnuExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExit.Click

@@ -1089,7 +1089,7 @@ Module ModSub
         End Try
         Return True
     End Function
-    Public Function DataSeek(ByVal dataName As String, ByVal strTable As String, ByVal sql As String) As Boolean
+    Public Function DataSeek(ByVal dataName As String, ByVal strTable As String, ByVal sql As String, ByVal ParamArray values() As Object) As Boolean
         Dim jmFile As String, Fdataname As String = Nothing, Fjmfile As String = Nothing, jm As Boolean
         jmFile = Mid(dataName, InStrRev(dataName, "\") + 1)
         jmFile = Replace(jmFile, ".mdb", ".gif")
@@ -1166,6 +1166,9 @@ Module ModSub
             Dim strSql As String = "Provider=Microsoft.Jet.OLEDB.4.0;Jet OLEDB:Database Password = DB_PASSWORD;Data Source = " & dataName
             Dim myConnectionString As New OleDbConnection(strSql)
             Dim dataSetCommand As New OleDbDataAdapter(sql, myConnectionString)
+            For Each v As Object In values
+                dataSetCommand.SelectCommand.Parameters.AddWithValue("?", v)
+            Next
             dataSetCommand.Fill(dsR, strTable)
             MdbTable = dsR.Tables(0)
             MdbRow = MdbTable.Rows(0)

@@ -150,7 +150,6 @@ Module ModXzch
 
     '---------加载音码查字名称列表------
     Friend Sub LoadChLb(ByVal arrLb() As String, ByVal n As Integer)
-        MeNet.TreeView1.Nodes.Clear()
         fill_treeleaf(arrLb, n)
 
         Dim Length As Integer = arrLb.Length
@@ -1671,13 +1670,7 @@ Line1:
         '创建有一定数量的表格
         Dim shL2 As Short = CShort(arrAdd.Count)
         ReDim WordInfor(shL2 - 1, 10)       '新建该数组长度
-        Dim numX As Integer
-        ' Results are shown two per grid row, rounded up. Seven results give 4 rows.
-        If shL2 Mod 2 = 0 Then
-            numX = shL2 \ 2
-        Else
-            numX = shL2 \ 2 + 1
-        End If
+        Dim numX As Integer = shL2
         DrawSpaceGrid(numX - 1, False)
         MeNet.ProgressBar1.Value = 90
 
@@ -1944,12 +1937,7 @@ Line1:
                 End If
             End If
 
-            Dim shL As Integer
-            If shR Mod 2 = 0 Then
-                shL = shR \ 2
-            Else
-                shL = shR \ 2 + 1
-            End If
+            Dim shL As Integer = shR
             ' The grid holds two results per row, rounded up, and has at least 30 rows. 75 results
             ' give 38 rows and 20 results give 30.
             If shL < 30 Then

@@ -76,9 +76,11 @@ Namespace Global.System.Data.OleDb
 
     Public Class OleDbDataAdapter
         Private ReadOnly adapter As SqliteDataAdapter
+        Public ReadOnly SelectCommand As OleDbCommand
 
         Public Sub New(ByVal sql As String, ByVal connection As OleDbConnection)
-            adapter = New SqliteDataAdapter(JetSql(sql), connection.Inner)
+            SelectCommand = New OleDbCommand(sql, connection)
+            adapter = New SqliteDataAdapter(SelectCommand.Inner)
         End Sub
 
         Public Function Fill(ByVal dataSet As DataSet, ByVal srcTable As String) As Integer

@@ -92,8 +92,10 @@ Public Class RulesTests
         Assert.True(JmjmFile(plain, "FILE_PASSWORD", "in"))
         File.Move(Path.Combine(dir, "data", "tseekmi.mdb"), Path.Combine(dir, "data", "tseek.db"))
         File.Delete(plain)
+        Dim cache As String = SjkLsWjj, fs As String = CxFs
         SjkLsWjj = dir & "\"
         CxFs = "记录号"
+        Try
         Dim db As String = dir & "\data\tseek.mdb"
         Dim k As Func(Of String, String) = Function(s) DcJmJmZf(s, 1, "FILE_PASSWORD")
         Assert.True(DataSeek(db, "hzck", "select ID,CM from hzck where ( mid(CM,2,1)= '" & k("帆") & "')"))
@@ -105,5 +107,8 @@ Public Class RulesTests
         Assert.True(DataSeek(db, "hzck", "select ID from hzck where ( mid(CM,1,2)= '" & k("顺水") & "')"))
         Assert.False(DataSeek(db, "hzck", "select ID from hzck where (ID = 9)"))
         Assert.True(File.Exists(dir & "/tseek.gif"))
+        Finally
+            SjkLsWjj = cache : CxFs = fs
+        End Try
     End Sub
 End Class

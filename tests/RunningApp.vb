@@ -33,7 +33,10 @@ Public Module RunningApp
         SCREEN_W = Screen.PrimaryScreen.Bounds.Width
         SCREEN_H = Screen.PrimaryScreen.WorkingArea.Height
         DirPath = Directory.GetCurrentDirectory & "\"
-        SjkLsWjj = DirPath
+        SjkLsWjj = Environment.GetFolderPath(Environment.SpecialFolder.InternetCache) & "\"
+        For Each db As String In {"hzck", "hfck", "hyzj", "yycz", "zhck", "zhcz", "yyjz", "yyjf"}
+            File.Delete(SjkLsWjj & db & ".gif")   'a fresh install has no decrypted copies yet
+        Next
         BackMoveWay = BackMoveWayLb.原地不动
         ForeMoveWay = BackMoveWayLb.原地不动
         PartName = PartWay.粒子
@@ -74,5 +77,52 @@ Public Module RunningApp
         Finally
             t.Stop()
         End Try
+    End Sub
+End Module
+
+''' <summary>What a user does in the main window: pick a tree node, type in the box, click a label or a grid cell.</summary>
+Public Module UserActions
+    ''' <summary>Selects the node at the path (node texts separated by \), as a click on it does.</summary>
+    Public Function PickNode(ByVal path As String) As TreeNode
+        Dim nodes As TreeNodeCollection = MeNet.TreeView1.Nodes
+        Dim node As TreeNode = Nothing
+        For Each part As String In path.Split("\"c)
+            node = nodes.Cast(Of TreeNode).First(Function(n) n.Text = part)
+            If MeNet.TreeView1.SelectedNode Is node Then MeNet.TreeView1.SelectedNode = Nothing
+            MeNet.TreeView1.SelectedNode = node
+            nodes = node.Nodes
+        Next
+        Application.DoEvents()
+        Return node
+    End Function
+
+    ''' <summary>Raises the control's Click as the mouse does.</summary>
+    Public Sub ClickOn(ByVal c As Object)
+        c.GetType.GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Types the key into the box and clicks the search label.</summary>
+    Public Sub Search(ByVal key As String)
+        MeNet.mnuText.Text = key
+        ClickOn(MeNet.LabSeek)
+    End Sub
+
+    ''' <summary>The texts the grid shows, top to bottom, up to the first empty row.</summary>
+    Public Function GridWords() As List(Of String)
+        Dim words As New List(Of String)
+        For Each r As DataGridViewRow In MeNet.DataGridView1.Rows
+            If r.Cells(0).Value Is Nothing OrElse CStr(r.Cells(0).Value) = "" Then Exit For
+            words.Add(CStr(r.Cells(0).Value))
+        Next
+        Return words
+    End Function
+
+    ''' <summary>Clicks the grid cell in the row, as the mouse does.</summary>
+    Public Sub ClickRow(ByVal row As Integer)
+        MeNet.DataGridView1.CurrentCell = MeNet.DataGridView1.Rows(row).Cells(0)
+        Dim m As Reflection.MethodInfo = GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        m.Invoke(MeNet.DataGridView1, {New DataGridViewCellEventArgs(0, row)})
+        Application.DoEvents()
     End Sub
 End Module

@@ -56,11 +56,43 @@ Module Site
         Dim p As String = Uri.UnescapeDataString(u.AbsolutePath).Replace("\", "/").TrimStart("/"c)
         If p.ToLower.StartsWith("telvivik/zcyh/") Then Return Nothing
         If p.Contains("..") Then Return Nothing
+        If u.Host.ToLower = "image.baidu.com" AndAlso p = "i" Then
+            type = "text/html; charset=gb2312"
+            Return Encoding.GetEncoding("gb2312").GetBytes(ImageSearch(u))
+        End If
         Dim file As String = Path.Combine(Path.Combine(root, u.Host.ToLower), p)
         If p = "" OrElse Directory.Exists(file) Then file = Path.Combine(file, "index.htm")
         If Not IO.File.Exists(file) Then Return Nothing
         type = TypeOf_(file)
         Return IO.File.ReadAllBytes(file)
+    End Function
+
+    ''' <summary>
+    ''' The picture search page for the query word (GB2312-encoded, as the program sends it): one entry per picture file of
+    ''' www/image.baidu.com/img whose name holds the word, with the fields the program reads (url, width, height, size in KB).
+    ''' </summary>
+    Private Function ImageSearch(ByVal u As Uri) As String
+        Dim word As String = ""
+        For Each pair As String In u.Query.TrimStart("?"c).Split("&"c)
+            If pair.ToLower.StartsWith("word=") Then word = Web.HttpUtility.UrlDecode(pair.Substring(5), Encoding.GetEncoding("gb2312"))
+        Next
+        Dim dir As String = Path.Combine(root, "image.baidu.com", "img")
+        Dim found = If(word = "" OrElse Not Directory.Exists(dir), New String() {}, Directory.GetFiles(dir).Where(Function(f) Path.GetFileName(f).Contains(word)).ToArray)
+        Dim sb As New StringBuilder("<html><body>")
+        If found.Length = 0 Then Return sb.Append("百度一下，找到相关图片0张</body></html>").ToString
+        sb.Append("看看输入的文字是否有误")
+        For Each f As String In found
+            Dim tokens As New List(Of String) From {"http://image.baidu.com/img/" & Path.GetFileName(f)}
+            tokens.AddRange(Enumerable.Repeat(",", 13))
+            Using img As Drawing.Image = Drawing.Image.FromFile(f)
+                tokens.AddRange({"width", ":" & img.Width & ",", "height", ":" & img.Height & ","})
+            End Using
+            tokens.AddRange(Enumerable.Repeat(",", 4))
+            tokens.AddRange({"filesize", ":", CStr(New FileInfo(f).Length \ 1024)})
+            tokens.AddRange(Enumerable.Repeat(",", 40))
+            sb.Append("""").Append(String.Join("""", tokens))
+        Next
+        Return sb.Append("""，共为您找到相关图片" & found.Length & "张</body></html>").ToString
     End Function
 
     Private Function TypeOf_(ByVal file As String) As String
