@@ -95,7 +95,15 @@ Partial Public Class FormNet
         {"趣味\动物类", {"走兽类", "飞禽类", "昆虫类", "爬游类"}},
         {"趣味\植物类", {"树木", "花草", "根叶果"}},
         {"趣味\数字类", {"零无半少空倍多", "一单只孤独", "二两三四五", "六七八九十", "百千万亿多"}},
-        {"趣味\人体类", {"头部", "四肢", "躯体"}}}
+        {"趣味\人体类", {"头部", "四肢", "躯体"}},
+        {"英语", {"词缀", "词汇", "句子"}},
+        {"英语\词缀", {"前缀", "后缀", "词根"}},
+        {"英语\词汇", {"词意", "综合单词"}},
+        {"英语\词汇\综合单词", {"小学英语", "初中英语", "高中英语", "高考英语", "新概念英语", "自考英语", "大学英语四级", "大学英语六级", "GRE英语", "MBA英语", "托福英语", "雅思英语", "研究生考试英语", "职称英语", "大学英语词组", "全部"}},
+        {"英语\词汇\综合单词\小学英语", {"小学一年级", "小学二年级", "小学三年级", "小学四年级", "小学五年级", "小学六年级"}},
+        {"英语\词汇\综合单词\新概念英语", {"新概念英语第一册", "新概念英语第二册", "新概念英语第三册", "新概念英语第四册"}},
+        {"英语\词汇\综合单词\职称英语", {"职称英语A类", "职称英语B类", "职称英语C类"}},
+        {"英语\句子", {"英语短句"}}}
 
     ''' <summary>
     ''' 选择树节点：确定查询方式 CxFs 和 treePath，载入子节点，开始浏览或等待输入
@@ -135,6 +143,13 @@ Partial Public Class FormNet
             Case "分类"
                 CloseFocus()
                 GetHyck("分类", node.Text)
+            Case "英语"
+                If yyqzcm Is Nothing Then
+                    LoadAffixes("yyqz", yyqzcm, yyqzcy)
+                    LoadAffixes("yyhz", yyhzcm, yyhzcy)
+                    LoadAffixes("yycg", yycgcm, yycgcy)
+                End If
+                If TreeLeaves.ContainsKey(node.FullPath) Then CloseFocus() Else GetFocus("请输入要查的单词！")
             Case "收藏本"
                 CloseFocus()
                 Dim lines() As String = Nothing
@@ -163,6 +178,8 @@ Partial Public Class FormNet
         Select Case CxFs
             Case "收藏本"
                 ShowWord(CStr(v), "", "")
+            Case "英语"
+                ShowEnglish(e.RowIndex, CStr(v))
             Case "音码", "记录号", "词目", "词义", "字数", "句子", "叠字", "结构", "词性", "趣味"
                 AutoSaveCmpz()
                 DataGridView1.Enabled = False
@@ -192,6 +209,80 @@ Partial Public Class FormNet
                 mnuCqbj.Enabled = DmtmsYN = "DMT"
                 DataGridView1.Enabled = True
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' 英语词缀表（CM、CY）读到两个对应的数组
+    ''' </summary>
+    Private Sub LoadAffixes(ByVal table As String, ByRef cm() As String, ByRef cy() As String)
+        If Not DataSeek(DirPath & "data\yycz.mdb", table, "select CM,CY from " & table) Then Exit Sub
+        ReDim cm(MdbTable.Rows.Count - 1), cy(MdbTable.Rows.Count - 1)
+        For i As Integer = 0 To MdbTable.Rows.Count - 1
+            cm(i) = MdbTable.Rows(i)(0).ToString
+            cy(i) = MdbTable.Rows(i)(1).ToString
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' 显示英语单词、词缀或句子：音标、分解及各部分意思、例句、同根词
+    ''' </summary>
+    Private Sub ShowEnglish(ByVal n As Integer, ByVal cell As String)
+        AutoSaveCmpz()
+        TextLockYN = True
+        FormGame.zjcsSelect = 0
+        Word.zj = Nothing
+        CyjlStr = Nothing
+        FormTitle = Nothing
+        Select Case treePath(1)
+            Case "词汇"
+                Word.cm = If(WordInfor(n, 3) <> Nothing, WordInfor(n, 3), cell)
+                Word.py = WordInfor(n, 1)
+                Word.cy = DcJmJmZf(WordInfor(n, 2), 2, YSMM)
+                GetCmfjZfYy(n)
+                GetYyLj(cell)
+                GetYyTgc(cell)
+                mnuFj.Enabled = True
+            Case "词缀"
+                Word.cm = cell
+                Word.py = ""
+                Word.cy = WordInfor(n, 1)
+                GetYyTgc(cell)
+                Hxdm = CyjlStr
+            Case Else
+                Word.cm = cell
+                Word.py = ""
+                Word.cy = WordInfor(n, 1)
+                GetEngJz(n)
+        End Select
+        Dim tif As String = DirPath & "image\" & cell & ".tif"
+        If File.Exists(tif) AndAlso DmtmsYN = "DMT" Then
+            Dim cyhs As Integer
+            GetCmdForXml(tif, cyhs)
+            GetTpForXml(tif)
+        ElseIf DmtmsYN = "DMT" Then
+            If AutoPartYN Then GetYwPart()
+            If AutoSeekYN Then GetYlBackImg()
+        End If
+        LabelJy.Enabled = True
+        LabelFy.Enabled = True
+        LabelWj.Enabled = True
+        LabelSt.Enabled = Not AutoSeekYN
+        mnuCqbj.Enabled = DmtmsYN = "DMT"
+        If DmtmsYN = "DMT" Then
+            MeGame.WebBrowser1.Visible = False
+            TextLockYN = False
+        Else
+            RichTextBox1.Text = Word.cm & "  " & Word.py & vbCrLf & Word.cy & vbCrLf & Word.zj & vbCrLf & CyjlStr
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' 分解：记录当前英语单词的分解
+    ''' </summary>
+    Private Sub mnuFj_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFj.Click
+        Dim f As New FormMain
+        f.Text = "英语单词分解"
+        f.ShowDialog()
     End Sub
 
     ''' <summary>
