@@ -507,7 +507,7 @@ Public Class FormMain
         Dim IE As Object
         Dim url As String
         url = "http://www.softreg.com.cn/Detail/<SOFTREG_PRODUCT_ID>/index.html"
-        IE = CreateObject("INTERNETEXPLORER.APPLICATION\")
+        IE = CreateObject("INTERNETEXPLORER.APPLICATION")
         IE.Navigate(url)
         IE.Visible = True
     End Sub

@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Threading
+Imports System.Web
 
 Partial Public Class FormNet
     Inherits System.Windows.Forms.Form
@@ -379,6 +380,31 @@ Partial Public Class FormNet
             Dim th As New Thread(AddressOf SeekImage)
             th.Start()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' 注册：未注册时打开用户注册窗口
+    ''' </summary>
+    Private Sub mnuReg_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuReg.Click
+        Dim f As New FormMain
+        f.Text = "用户注册"
+        f.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' 开发用：取百度词典上当前词目的网页，放在文本框中
+    ''' </summary>
+    Private Sub 从百度词典上取东西ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 从百度词典上取东西ToolStripMenuItem.Click
+        If Word.cm = Nothing Then Exit Sub
+        Dim yStr As String = If(CxFs = "英语", Word.cm.Replace("+", ""), HttpUtility.UrlEncode(Word.cm, System.Text.Encoding.GetEncoding("GB2312")).ToUpper)
+        RichTextBox1.Text = gethtml("http://dict.baidu.com/s?wd=" & yStr & "&tn=dict", "gb2312")
+    End Sub
+
+    ''' <summary>
+    ''' 开发用：把网站 FTP 上 /wwwroot/ 下文本框所填目录的文件名列到 d:\sourcelist.txt
+    ''' </summary>
+    Private Sub 临时用ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 临时用ToolStripMenuItem.Click
+        GetNetFileNameListForFTP(Trim(mnuText.Text))
     End Sub
 
     Private Sub mnuExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExit.Click

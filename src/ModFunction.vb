@@ -359,7 +359,7 @@ Module ModFunction
 
     ''' <summary>
     ''' 按密码生成的码表：(0) 加密表，(1) 解密表，各 65536 项。
-    ''' GB2312 中的汉字换成韩文音节（AC00-D7A3）中的字，二者不相交，码字按字排序时仍各自成组
+    ''' GB2312 中的汉字换成 GBK 中其余的汉字（4E00-9FA5 中不在 GB2312 的字），二者不相交，码字仍可按 GBK 写入文本文件
     ''' </summary>
     Private Function GetCodeTable(ByVal key As String) As Char()()
         If key Is Nothing Then key = ""
@@ -379,7 +379,10 @@ Module ModFunction
                 Next
             Next
             Dim codes As New List(Of Integer)
-            For i As Integer = &HAC00 To &HD7A3 : codes.Add(i) : Next
+            Dim inPlain As New HashSet(Of Char)(plain)
+            For i As Integer = &H4E00 To &H9FA5
+                If Not inPlain.Contains(ChrW(i)) Then codes.Add(i)
+            Next
             Dim state As UInteger = Fnv(key) Or 1UI
             For i As Integer = codes.Count - 1 To 1 Step -1
                 state = NextState(state)

@@ -1379,6 +1379,7 @@ Module ModSub
     Private Delegate Sub SetFormTitle(ByVal str As String)
     Private Sub DrawFormTitle()
         MeNet.Text = FormTitle
+        MeNet.mnuReg.Visible = Not RegYN
     End Sub
 
     ''' <summary>

@@ -15,7 +15,7 @@ if ! (exec 3<>/dev/tcp/127.0.0.1/$site_port) 2>/dev/null; then
   mono "$top/stubs/site/bin/Debug/net48/Site.exe" $site_port "$top/stubs/site/www" > /tmp/telvivik-site.log 2>&1 & service_pids+=($!)
 fi
 if ! (exec 3<>/dev/tcp/127.0.0.1/21) 2>/dev/null; then
-  python3 -m pyftpdlib -i 127.0.0.1 -p 21 -d "$top/stubs/ftp" -u ftpuser -P '<FTP_PASSWORD>' -w > /tmp/telvivik-ftp.log 2>&1 & service_pids+=($!)
+  /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 21 -d "$top/stubs/ftp" -u ftpuser -P '<FTP_PASSWORD>' -w > /tmp/telvivik-ftp.log 2>&1 & service_pids+=($!)
 fi
 for i in $(seq 1 50); do (exec 3<>/dev/tcp/127.0.0.1/$site_port) 2>/dev/null && (exec 3<>/dev/tcp/127.0.0.1/21) 2>/dev/null && break; sleep 0.2; done
 export FONTCONFIG_FILE="$top/stubs/fonts.conf" LANG=zh_CN.GBK LC_ALL=zh_CN.GBK MONO_IOMAP=all http_proxy=http://127.0.0.1:$site_port no_proxy=www.mysite.example,localhost,127.0.0.1

@@ -1,17 +1,31 @@
 Imports System.Threading
 
-''' <summary>The program run as a user runs it (its launcher in its own run folder), seen and driven through xdotool.</summary>
+''' <summary>
+''' The program run as a user runs it (its launcher in its own run folder), on a display of its own (an Xvfb started here,
+''' so the windows of the program running inside the tests are not in the way), seen and driven through xdotool.
+''' </summary>
 Public Class AppProcess
     Implements IDisposable
     Public ReadOnly Folder As String
     Public ReadOnly Proc As Process
-    Private ReadOnly before As New HashSet(Of String)(Windows())
+    Public ReadOnly Display As String
+    Private ReadOnly xvfb As Process
+    Private ReadOnly before As HashSet(Of String)
 
-    Public Sub New(Optional ByVal folder As String = Nothing)
+    Public Sub New(Optional ByVal folder As String = Nothing, Optional ByVal sameDisplayAs As AppProcess = Nothing)
         Me.Folder = If(folder, NewRunFolder())
+        If sameDisplayAs Is Nothing Then
+            Display = ":" & (200 + New Random().Next(500))
+            xvfb = Process.Start(New ProcessStartInfo("Xvfb", Display & " -screen 0 1280x1024x24") With {.UseShellExecute = False})
+            Thread.Sleep(1500)
+        Else
+            Display = sameDisplayAs.Display
+        End If
+        before = New HashSet(Of String)(Windows())
         Dim launcher As String = Path.Combine(Me.Folder, "telvivik")
         If Not File.Exists(launcher) Then File.Copy("/usr/bin/mono-sgen", launcher)
         Dim psi As New ProcessStartInfo(launcher, "telvivik.exe") With {.WorkingDirectory = Me.Folder, .UseShellExecute = False}
+        psi.EnvironmentVariables("DISPLAY") = Display
         Proc = Process.Start(psi)
     End Sub
 
@@ -27,12 +41,20 @@ Public Class AppProcess
         Return Nothing
     End Function
 
-    Private Shared Function Windows() As String()
+    ''' <summary>Presses Return in the message box: its first button (是 / OK).</summary>
+    Public Sub Answer(ByVal box As String)
+        Xdotool("windowfocus --sync " & box)
+        Xdotool("key Return")
+    End Sub
+
+    Private Function Windows() As String()
         Return Xdotool("search --onlyvisible --name .").Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
-    Public Shared Function Xdotool(ByVal args As String) As String
-        Dim p As Process = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
+    Public Function Xdotool(ByVal args As String) As String
+        Dim psi As New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8}
+        psi.EnvironmentVariables("DISPLAY") = Display
+        Dim p As Process = Process.Start(psi)
         Dim o As String = p.StandardOutput.ReadToEnd
         p.WaitForExit()
         Return o
@@ -41,5 +63,6 @@ Public Class AppProcess
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Proc.HasExited Then Proc.Kill()
         Proc.WaitForExit()
+        If xvfb IsNot Nothing Then xvfb.Kill() : xvfb.WaitForExit()
     End Sub
 End Class

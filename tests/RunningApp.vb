@@ -12,7 +12,7 @@ Public Module RunningApp
     Public Function NewRunFolder() As String
         Dim src As String = Path.GetDirectoryName(GetType(RunningApp).Assembly.Location) & "/"
         Dim dir As String = Path.Combine(Path.GetTempPath(), "telvivik-run-" & Guid.NewGuid.ToString("N"))
-        For Each sub_ As String In {"data", "pic", "tempImg", "image", "myImage"}
+        For Each sub_ As String In {"data", "pic", "tempImg", "image", "myImage", "d:", "g:", "E:"}
             Directory.CreateDirectory(Path.Combine(dir, sub_))
         Next
         For Each f As String In Directory.GetFiles(src, "*", SearchOption.AllDirectories)

@@ -32,15 +32,16 @@ Public Class StartTests
         Using first As New AppProcess()
             Dim main As String = first.WaitWindow("清词丽句 V3.0", 90)
             Assert.NotNull(main)
-            Using second As New AppProcess(first.Folder)
-                Assert.NotNull(second.WaitWindow("禁止运行", 30))
-                AppProcess.Xdotool("key Return")
+            Using second As New AppProcess(first.Folder, first)
+                Dim refusal As String = second.WaitWindow("禁止运行", 30)
+                Assert.NotNull(refusal)
+                second.Answer(refusal)
                 Assert.True(second.Proc.WaitForExit(15000))
             End Using
             Assert.False(first.Proc.HasExited)
-            AppProcess.Xdotool("mousemove --window " & main & " 28 13 click 1")
+            first.Xdotool("mousemove --window " & main & " 28 13 click 1")
             Threading.Thread.Sleep(1000)
-            AppProcess.Xdotool("mousemove --window " & main & " 63 162 click 1")
+            first.Xdotool("key Up Return")   '退出, the last item of 文件
             Assert.True(first.Proc.WaitForExit(15000))
         End Using
     End Sub
@@ -54,8 +55,9 @@ Public Class StartTests
         File.Delete(Path.Combine(folder, "data", "hzck.db"))
         Using app As New AppProcess(folder)
             For answer As Integer = 1 To 3   '升级程序？是 → 升级程序丢失 → 更新数据库？是
-                Assert.NotNull(app.WaitWindow("友情提示", 60))
-                AppProcess.Xdotool("key Return")
+                Dim question As String = app.WaitWindow("友情提示", 60)
+                Assert.NotNull(question)
+                app.Answer(question)
                 Threading.Thread.Sleep(1500)
             Next
             Assert.NotNull(app.WaitWindow("清词丽句 V3.0", 90))

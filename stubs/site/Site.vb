@@ -60,6 +60,7 @@ Module Site
             type = "text/html; charset=gb2312"
             Return Encoding.GetEncoding("gb2312").GetBytes(ImageSearch(u))
         End If
+        If u.Host.ToLower = "dict.baidu.com" AndAlso p = "s" Then p = QueryWord(u, "wd") & ".htm"   'the dictionary page of the word
         Dim file As String = Path.Combine(Path.Combine(root, u.Host.ToLower), p)
         If p = "" OrElse Directory.Exists(file) Then file = Path.Combine(file, "index.htm")
         If Not IO.File.Exists(file) Then Return Nothing
@@ -72,10 +73,7 @@ Module Site
     ''' www/image.baidu.com/img whose name holds the word, with the fields the program reads (url, width, height, size in KB).
     ''' </summary>
     Private Function ImageSearch(ByVal u As Uri) As String
-        Dim word As String = ""
-        For Each pair As String In u.Query.TrimStart("?"c).Split("&"c)
-            If pair.ToLower.StartsWith("word=") Then word = Web.HttpUtility.UrlDecode(pair.Substring(5), Encoding.GetEncoding("gb2312"))
-        Next
+        Dim word As String = QueryWord(u, "word")
         Dim dir As String = Path.Combine(root, "image.baidu.com", "img")
         Dim found = If(word = "" OrElse Not Directory.Exists(dir), New String() {}, Directory.GetFiles(dir).Where(Function(f) Path.GetFileName(f).Contains(word)).ToArray)
         Dim sb As New StringBuilder("<html><body>")
@@ -95,9 +93,18 @@ Module Site
         Return sb.Append("""，共为您找到相关图片" & found.Length & "张</body></html>").ToString
     End Function
 
+    ''' <summary>The value of a query parameter, %-decoded as GB2312 (the program's encoding for Chinese words).</summary>
+    Private Function QueryWord(ByVal u As Uri, ByVal name As String) As String
+        For Each pair As String In u.Query.TrimStart("?"c).Split("&"c)
+            If pair.ToLower.StartsWith(name & "=") Then Return Web.HttpUtility.UrlDecode(pair.Substring(name.Length + 1), Encoding.GetEncoding("gb2312"))
+        Next
+        Return ""
+    End Function
+
     Private Function TypeOf_(ByVal file As String) As String
         Select Case Path.GetExtension(file).ToLower
-            Case ".htm", ".html" : Return "text/html; charset=utf-8"
+            Case ".html" : Return "text/html; charset=utf-8"
+            Case ".htm" : Return "text/html"
             Case ".jpg", ".jpeg" : Return "image/jpeg"
             Case ".gif" : Return "image/gif"
             Case ".png" : Return "image/png"
