@@ -7,6 +7,10 @@ here="$(cd "$(dirname "$0")" && pwd)"
 source "$here/stubs/services.sh"
 trap '[ ${#service_pids[@]} -gt 0 ] && kill "${service_pids[@]}" 2>/dev/null; true' EXIT
 cd "$here/src/bin/Debug/net48"
+# The Windows desktop is not here: its wallpaper setting is a value in Mono's own registry, pointing at a file of the run folder.
+desk="$HOME/.mono/registry/CurrentUser/control panel/desktop"
+mkdir -p "$desk"
+[ -f "$desk/values.xml" ] || printf '<values>\n<value name="Wallpaper" type="string">%s/pic/desktop.bmp</value>\n</values>\n' "$PWD" > "$desk/values.xml"
 if [ -n "${DISPLAY:-}" ]; then
   ./telvivik telvivik.exe
 else

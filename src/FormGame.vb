@@ -277,7 +277,7 @@ Public Class FormGame
             ' Image source in order: the cached tempImg\<ID>.jpg, a copy of the live background,
             ' and on any exception SjBackImg.
             If File.Exists(cymfpath) Then
-                bitmap = New Bitmap(cymfpath)
+                bitmap = New Bitmap(NativePath(cymfpath))
             Else
                 ' While BackLockYN is set, the drawing thread draws only BackImg0. That keeps the
                 ' clone from running while the loop is reading BackImg.
@@ -306,14 +306,14 @@ Public Class FormGame
         ' Only an already existing _bak file is overwritten here; none is created.
         If File.Exists(backpath) Then
             Try
-                bitmap.Save(backpath)
+                bitmap.Save(NativePath(backpath))
             Catch
             End Try
         End If
         Try
             ' Overwrites the current wallpaper file itself. UPDATEINIFILE keeps the setting, and
             ' SENDWININICHANGE tells running programs to reload it.
-            bitmap.Save(back, Imaging.ImageFormat.Bmp)   '在改变桌面背景之前须保存为bmp后缀名
+            bitmap.Save(NativePath(back), Imaging.ImageFormat.Bmp)   '在改变桌面背景之前须保存为bmp后缀名
             SystemParametersInfo(SPI_SETDESKWALLPAPER, 0, back, SPIF_UPDATEINIFILE Or SPIF_SENDWININICHANGE)
         Catch ex As Exception
             Beep()
@@ -351,7 +351,7 @@ Public Class FormGame
                     File.Delete(bjtPath)
                     BackLockYN = True
                     Dim cymfbit As Bitmap = BackImg.Clone
-                    cymfbit.Save(bjtPath, Imaging.ImageFormat.Jpeg)
+                    cymfbit.Save(NativePath(bjtPath), Imaging.ImageFormat.Jpeg)
                     MeNet.mnuText.Text = "图片收藏成功！"
                     Beep()
                     BackLockYN = False
@@ -361,7 +361,7 @@ Public Class FormGame
             End If
             BackLockYN = True
             Dim cymfbitmap As Bitmap = BackImg.Clone
-            cymfbitmap.Save(bjtPath, Imaging.ImageFormat.Jpeg)
+            cymfbitmap.Save(NativePath(bjtPath), Imaging.ImageFormat.Jpeg)
             MeNet.mnuText.Text = "图片收藏成功！"
             Beep()
             BackLockYN = False
@@ -458,7 +458,7 @@ Public Class FormGame
             If InStr(back, "_word") > 0 Then
                 nobj = Mid(back, 1, InStr(back, "_word") - 1) + "_bak" + Strings.Right(back, 4)
                 If File.Exists(nobj) Then
-                    bakImg = New Bitmap(nobj)
+                    bakImg = New Bitmap(NativePath(nobj))
                 Else
                     Beep()
                     MeNet.mnuText.Text = "设置出错!"
@@ -472,12 +472,12 @@ Public Class FormGame
                 ' becomes the clean base for every later overlay.
                 If File.Exists(nobj) = False Then
                     If File.Exists(back) Then
-                        bakImg = New Bitmap(back)
-                        bakImg.Save(nobj)
+                        bakImg = New Bitmap(NativePath(back))
+                        bakImg.Save(NativePath(nobj))
                     End If
                 Else
                     If File.Exists(nobj) Then
-                        bakImg = New Bitmap(nobj)
+                        bakImg = New Bitmap(NativePath(nobj))
                     End If
                 End If
                 If a > 1 Then saveImg = Mid(back, 1, InStr(back, ".") - 1) + "_word" + Strings.Right(back, 4)
@@ -505,7 +505,7 @@ Public Class FormGame
             bmagic.DrawString(cjj(pc), ziTi, tBrush, SCREEN_W - (ziTi.Size + 8) * pc, ziTi.Size + 8, sf)
         Next
         Try
-            bitmap.Save(saveImg, Imaging.ImageFormat.Bmp)   '在改变桌面背景之前须保存为bmp后缀名
+            bitmap.Save(NativePath(saveImg), Imaging.ImageFormat.Bmp)   '在改变桌面背景之前须保存为bmp后缀名
         Catch ex As Exception
             Beep()
             MeNet.mnuText.Text = "保存失败!"
@@ -621,7 +621,7 @@ Public Class FormGame
         dmtzj = DirPath & "pic\多彩线条.gif"
         Dim mftx As Bitmap
         If File.Exists(dmtzj) Then
-            mftx = New Bitmap(dmtzj)
+            mftx = New Bitmap(NativePath(dmtzj))
         Else
             mftx = My.Resources.黄星
             mftx = New Bitmap(mftx, 700, 10)

@@ -385,7 +385,7 @@ Public Class FormMain
                 Dim im_thumb As Bitmap
                 im_thumb = bm.GetThumbnailImage(150, 108, Nothing, Nothing)
                 Dim t As String = DirPath & "tempImg\" & Word.ID & "-" & Jqm & ".jpg"
-                im_thumb.Save(t, System.Drawing.Imaging.ImageFormat.Jpeg)
+                im_thumb.Save(NativePath(t), System.Drawing.Imaging.ImageFormat.Jpeg)
                 gc.Dispose() : im_thumb.Dispose()
                 MeNet.mnuText.Text = ""
 

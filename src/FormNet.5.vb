@@ -104,7 +104,8 @@ Partial Public Class FormNet
         {"英语\词汇\综合单词\小学英语", {"小学一年级", "小学二年级", "小学三年级", "小学四年级", "小学五年级", "小学六年级"}},
         {"英语\词汇\综合单词\新概念英语", {"新概念英语第一册", "新概念英语第二册", "新概念英语第三册", "新概念英语第四册"}},
         {"英语\词汇\综合单词\职称英语", {"职称英语A类", "职称英语B类", "职称英语C类"}},
-        {"英语\句子", {"英语短句"}}}
+        {"英语\句子", {"英语短句"}},
+        {"词展", {"全屏词展", "桌面词展"}}}
 
     ''' <summary>
     ''' 选择树节点：确定查询方式 CxFs 和 treePath，载入子节点，开始浏览或等待输入
@@ -151,6 +152,48 @@ Partial Public Class FormNet
                     LoadAffixes("yycg", yycgcm, yycgcy)
                 End If
                 If TreeLeaves.ContainsKey(node.FullPath) Then CloseFocus() Else GetFocus("请输入要查的单词！")
+            Case "词展"
+                CloseFocus()
+                FormGame.clickJs = 1
+                GetSjBackImgAll()
+                If node.Text = "桌面词展" Then
+                    Dim caption As New FormLrc
+                    caption.Show()
+                    MeGame.Hide()
+                    WindowState = FormWindowState.Minimized
+                Else
+                    If node.Text = "全屏词展" Then
+                        MeGame.FormBorderStyle = Windows.Forms.FormBorderStyle.None
+                        MeGame.Bounds = Screen.PrimaryScreen.Bounds
+                        FormGame.myBuffer = FormGame.currentContext.Allocate(MeGame.CreateGraphics(), MeGame.DisplayRectangle)
+                    End If
+                    Dim t As String = ""
+                    GetCzText(t)
+                    TextLockYN = True
+                    Word.cy = t
+                    Word.size = GetWordSize(t & "加加", New Font("黑体", 60, FontStyle.Regular, GraphicsUnit.Pixel))
+                    TextLockYN = False
+                    MeGame.WebBrowser1.Visible = False
+                End If
+            Case "音乐词展"
+                CloseFocus()
+                FormGame.ylYN = True
+                MjpdNo = 0
+                GetForeImgName()
+                GetSjBackImgAll()
+                Dim songs() As String = Nothing
+                If NetFileReadToArray("http://media.example/AutoMv/data/" & If(AutoYycz = "yw", "外国歌", "中文歌") & ".txt", songs) Then
+                    ReDim WordInfor(songs.Length - 1, 1)
+                    For i As Integer = 0 To songs.Length - 1
+                        WordInfor(i, 0) = "http://www.music-site.example/AutoMv\music\" & songs(i)
+                        WordInfor(i, 1) = Path.GetFileNameWithoutExtension(songs(i))
+                    Next
+                    DrawSpaceGrid(songs.Length - 1, False)
+                    WriteChToGrid(0, CShort(songs.Length), Nothing)
+                Else
+                    mnuText.Text = "读远程资源失败！"
+                End If
+                MeGame.WebBrowser1.Visible = False
             Case "收藏本"
                 CloseFocus()
                 Dim lines() As String = Nothing
@@ -181,6 +224,15 @@ Partial Public Class FormNet
                 ShowWord(CStr(v), "", "")
             Case "英语"
                 ShowEnglish(e.RowIndex, CStr(v))
+            Case "音乐词展"
+                MyPlay.URL = WordInfor(e.RowIndex, 0)
+                Word.cm = CStr(v)
+                FormGame.srcBitmap = Nothing
+                ReaderGc()
+                MjpdNo = 3
+                CyjlStr = "downok"
+                FormGame.yxjf = 1
+                MeGame.rnuSsYp.Enabled = True
             Case "音码", "记录号", "词目", "词义", "字数", "句子", "叠字", "结构", "词性", "趣味"
                 AutoSaveCmpz()
                 DataGridView1.Enabled = False
@@ -271,6 +323,8 @@ Partial Public Class FormNet
         mnuCqbj.Enabled = DmtmsYN = "DMT"
         If DmtmsYN = "DMT" Then
             MeGame.WebBrowser1.Visible = False
+            MeGame.rnuBjzm.Enabled = True
+            MeGame.rnuSccj.Enabled = True
             TextLockYN = False
         Else
             RichTextBox1.Text = Word.cm & "  " & Word.py & vbCrLf & Word.cy & vbCrLf & Word.zj & vbCrLf & CyjlStr
@@ -299,6 +353,8 @@ Partial Public Class FormNet
         Word.cyheight = CInt(cySize.Height * (1 + Int(cySize.Width / Math.Max(100, MeGame.DisplayRectangle.Width - 40))))
         If DmtmsYN = "DMT" Then
             MeGame.WebBrowser1.Visible = False
+            MeGame.rnuBjzm.Enabled = True
+            MeGame.rnuSccj.Enabled = True
             TextLockYN = False
         Else
             RichTextBox1.Text = cm & "  " & py & vbCrLf & cy
@@ -405,6 +461,14 @@ Partial Public Class FormNet
     ''' </summary>
     Private Sub 临时用ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 临时用ToolStripMenuItem.Click
         GetNetFileNameListForFTP(Trim(mnuText.Text))
+    End Sub
+
+    ''' <summary>
+    ''' 软件系统配置
+    ''' </summary>
+    Private Sub mnuYjxtpz_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuYjxtpz.Click
+        Dim f As New FormSet
+        f.Show()
     End Sub
 
     Private Sub mnuExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExit.Click

@@ -414,7 +414,7 @@ Partial Public Class ImgBrows
 
                     If mnuDtJt.Text = "动态" Then  '是背景中的动态图片时：================
 
-                        tp22 = New Bitmap(tp)
+                        tp22 = New Bitmap(NativePath(tp))
                         Dim FrameDim As New FrameDimension(tp22.FrameDimensionsList(0))
                         cpx = tp22.GetFrameCount(FrameDim)
                         ' A New Bitmap with a size draws only the current frame, so multi-frame
@@ -448,7 +448,7 @@ Partial Public Class ImgBrows
                     cpx = 1
                     If mnuDtJt.Text = "动态" Then  '是前景中的动态图片时：================
 
-                        tp2 = New Bitmap(tp)
+                        tp2 = New Bitmap(NativePath(tp))
                         Dim FrameDim As New FrameDimension(tp2.FrameDimensionsList(0))
                         cpx = tp2.GetFrameCount(FrameDim)
                         If imgLxYhm.ToLower = ".gif" Then

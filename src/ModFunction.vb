@@ -338,6 +338,25 @@ Module ModFunction
         End Try
     End Function
 
+    ''' <summary>
+    ''' 图像文件的路径：System.Drawing 把路径直接交给系统的图像库，在非 Windows 上先把 \ 换成 /，并按实际大小写找到各级目录和文件
+    ''' </summary>
+    Public Function NativePath(ByVal p As String) As String
+        If p Is Nothing OrElse Path.DirectorySeparatorChar = "\"c Then Return p
+        Dim parts() As String = p.Replace("\", "/").Split("/"c)
+        Dim result As String = parts(0)
+        For i As Integer = 1 To parts.Length - 1
+            Dim name As String = parts(i)
+            Dim parent As String = If(result = "", "/", result)
+            If name <> "" AndAlso Directory.Exists(parent) Then
+                Dim names() As String = Directory.GetFileSystemEntries(parent).Select(Function(e) Path.GetFileName(e)).ToArray
+                If Array.IndexOf(names, name) < 0 Then name = If(names.FirstOrDefault(Function(n) String.Equals(n, name, StringComparison.OrdinalIgnoreCase)), name)
+            End If
+            result = result & "/" & name
+        Next
+        Return result
+    End Function
+
     Private Function IsHz(ByVal c As Char) As Boolean
         Return AscW(c) >= &H4E00 AndAlso AscW(c) <= &H9FFF
     End Function

@@ -37,7 +37,7 @@ Module ModImg
             backImgBdPathExt = Nothing
             ' Without a background file nothing is saved. The foreground is optional.
             If File.Exists(BackImgBdPath) = True Then
-                backimg = System.Drawing.Bitmap.FromFile(BackImgBdPath)
+                backimg = System.Drawing.Bitmap.FromFile(NativePath(BackImgBdPath))
                 backImgBdPathExt = BackImgBdPath.Substring(BackImgBdPath.LastIndexOf(".") + 1).ToLower
             Else
                 MeNet.mnuText.Text = "保存失败!"
@@ -176,7 +176,7 @@ Module ModImg
             Dim arr() As Byte                         '通过取Stream的每字节的值以存入数组中
 
             '要得到摄影图片的扩展名
-            foreimg = System.Drawing.Bitmap.FromFile(ForeImgBdPath)
+            foreimg = System.Drawing.Bitmap.FromFile(NativePath(ForeImgBdPath))
             foreImgBdPathExt = ForeImgBdPath.Substring(ForeImgBdPath.LastIndexOf(".") + 1).ToLower
 
             Select Case foreImgBdPathExt                    '为摄影图片选择图片格式
@@ -228,13 +228,13 @@ Module ModImg
             Dim backImgBdPathExt As String = Mid(BackImgBdPath, InStrRev(BackImgBdPath, ".") + 1).ToLower
             Select Case backImgBdPathExt
                 Case "jpg"
-                    backimg.Save(BackImgBdPath, Imaging.ImageFormat.Jpeg)
+                    backimg.Save(NativePath(BackImgBdPath), Imaging.ImageFormat.Jpeg)
                 Case "jpeg"
-                    backimg.Save(BackImgBdPath, Imaging.ImageFormat.Jpeg)
+                    backimg.Save(NativePath(BackImgBdPath), Imaging.ImageFormat.Jpeg)
                 Case "gif"
-                    backimg.Save(BackImgBdPath, Imaging.ImageFormat.Gif)
+                    backimg.Save(NativePath(BackImgBdPath), Imaging.ImageFormat.Gif)
                 Case "png"
-                    backimg.Save(BackImgBdPath, Imaging.ImageFormat.Png)
+                    backimg.Save(NativePath(BackImgBdPath), Imaging.ImageFormat.Png)
             End Select
 
             mstream.Close()
@@ -258,7 +258,7 @@ Module ModImg
             Dim memx As String = foreimgNode.InnerText                     '取出node的内容
             mstream = New MemoryStream(Convert.FromBase64String(memx))          '新建新的Stream读取
             Dim foreimg As Image = New Bitmap(mstream)                              '取出摄影图片
-            If ForeDhzs > 1 Then foreimg.Save(ForeImgBdPath, Imaging.ImageFormat.Gif)
+            If ForeDhzs > 1 Then foreimg.Save(NativePath(ForeImgBdPath), Imaging.ImageFormat.Gif)
 
             mstream.Close()
             Return foreimg
@@ -1000,7 +1000,7 @@ mtp10:
                                 BackImg = SjBackImg
                                 BackDhzs = 1
                             Else
-                                BackImg = Image.FromFile(BackImgBdPath)
+                                BackImg = Image.FromFile(NativePath(BackImgBdPath))
                             End If
 
                             BackMoveWay = BackMoveWayLb.原地不动
@@ -1175,7 +1175,7 @@ mtp10:
 
                         If FormGame.ylYN = False Then
                             If yYM.ToLower = "jpg" Or yYM.ToLower = "peg" Then
-                                objBitmap.Save(BackImgBdPath, Imaging.ImageFormat.Jpeg)
+                                objBitmap.Save(NativePath(BackImgBdPath), Imaging.ImageFormat.Jpeg)
                             ElseIf yYM.ToLower = "gif" Then
                                 ' GIFs are downloaded again as the original bytes rather than
                                 ' re-encoded from objBitmap.
@@ -1185,9 +1185,9 @@ mtp10:
                                 Catch ex As Exception
                                 End Try
                             ElseIf yYM.ToLower = "png" Then
-                                objBitmap.Save(BackImgBdPath, Imaging.ImageFormat.Png)
+                                objBitmap.Save(NativePath(BackImgBdPath), Imaging.ImageFormat.Png)
                             Else
-                                objBitmap.Save(BackImgBdPath, Imaging.ImageFormat.Jpeg)
+                                objBitmap.Save(NativePath(BackImgBdPath), Imaging.ImageFormat.Jpeg)
                             End If
                             Dim frameDimension As FrameDimension = New FrameDimension(objBitmap.FrameDimensionsList(0))
                             ' The frame count is read before the resize, because the resized copy
@@ -1364,7 +1364,7 @@ nextmp:
                             If objBitmap.Width >= hight AndAlso objBitmap.Height >= width Then
                                 photoCount = photoCount + 1
                                 BackImgBdPath = DirPath & "tempImg\" & photoCount.ToString & ".jpg"
-                                objBitmap.Save(BackImgBdPath, Imaging.ImageFormat.Jpeg)
+                                objBitmap.Save(NativePath(BackImgBdPath), Imaging.ImageFormat.Jpeg)
 
                                 objBitmap.Dispose()
                             End If
@@ -1464,7 +1464,7 @@ nextmp:
                 ' Files of 500 bytes or less count as failed downloads, and the resource image is
                 ' used.
                 If fxx.Length > 500 Then
-                    ForeImg = Image.FromFile(fiPath)
+                    ForeImg = Image.FromFile(NativePath(fiPath))
                     ForeImg.MakeTransparent()
                     Try
                         Dim frameDimension As FrameDimension = New FrameDimension(ForeImg.FrameDimensionsList(0))
@@ -1554,7 +1554,7 @@ nextmp:
                     File.Delete(fiPath)
                 Catch ex As Exception
                     Try
-                        fbit = Image.FromFile(fiPath)
+                        fbit = Image.FromFile(NativePath(fiPath))
                     Catch ex2 As Exception
 
                     End Try
@@ -1565,7 +1565,7 @@ nextmp:
                 Try
                     Dim fReq As New WebClient
                     fReq.DownloadFile(czjs, fiPath)
-                    fbit = Image.FromFile(fiPath)
+                    fbit = Image.FromFile(NativePath(fiPath))
                     fReq.Dispose()
                 Catch ex As Exception
                     fbit = My.Resources.讲课男孩

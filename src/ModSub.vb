@@ -856,7 +856,7 @@ Module ModSub
             End If
             Dim bitmap As System.Drawing.Bitmap = getBackImgForXml(tpFile)
             If BackDhzs > 1 Then
-                bitmap = New System.Drawing.Bitmap(BackImgBdPath)
+                bitmap = New System.Drawing.Bitmap(NativePath(BackImgBdPath))
             End If
             BackLockYN = True
             BackImg = bitmap.Clone()
@@ -865,7 +865,7 @@ Module ModSub
             If ForeDhzs > 0 Then
                 ForeImg = getForeImgForXml(tpFile)
                 If ForeDhzs > 1 Then
-                    ForeImg = New System.Drawing.Bitmap(ForeImgBdPath)
+                    ForeImg = New System.Drawing.Bitmap(NativePath(ForeImgBdPath))
                     ForeImg0 = ForeImg
                 End If
             End If

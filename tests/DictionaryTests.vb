@@ -139,7 +139,7 @@ Public Class DictionaryTests
     Public Sub FavouritesAreListedAndEditedInPlace()
         PickNode("收藏本")
         Assert.Equal("一心一意", GridWords()(0))
-        Assert.Equal(7, GridWords().Count)
+        Assert.Equal(File.ReadAllLines(DirPath & "data/scb.txt", Text.Encoding.Default).Count(Function(l) l <> ""), GridWords().Count)
         MeNet.mnuScbPj.PerformClick()
         Assert.True(MeNet.mnuScbPj.Checked)
         MeNet.RichTextBox1.Text = MeNet.RichTextBox1.Text & "守株待兔" & vbCrLf
