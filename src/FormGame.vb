@@ -1561,7 +1561,7 @@ GameDraw:
                     myBuffer.Graphics.DrawString(cyTemp & ":" & pyTemp, wordCy, Brushes.White, 25, 100)
                     myBuffer.Graphics.DrawString(yxjb, wordCy, Brushes.White, 17, 140)
                     For pc As Integer = 0 To ylCjb.Count - 1
-                        myBuffer.Graphics.DrawString(StrDup(ylCjb(pc), "★"), wordCy, Brushes.Red, 0, 180 + pc * 20)
+                        myBuffer.Graphics.DrawString(StrDup(CInt(ylCjb(pc)), "★"), wordCy, Brushes.Red, 0, 180 + pc * 20)
                     Next
                     If ForeLockYN Then
                         myRectf = New Rectangle(275, 80, 400, 400)
@@ -1792,6 +1792,7 @@ LaLa2:
     Private Sub FormGame_MouseDown(sender As Object, e As MouseEventArgs)
         MousePressPoint = e.Location
         offset = New Point(xi, yi)
+        If ylYN Then GameClick(e.Location)
     End Sub
     Private Sub FormGame_MouseMove(sender As Object, e As MouseEventArgs)
         If e.Button <> MouseButtons.Left Then Exit Sub

@@ -105,7 +105,9 @@ Partial Public Class FormNet
         {"英语\词汇\综合单词\新概念英语", {"新概念英语第一册", "新概念英语第二册", "新概念英语第三册", "新概念英语第四册"}},
         {"英语\词汇\综合单词\职称英语", {"职称英语A类", "职称英语B类", "职称英语C类"}},
         {"英语\句子", {"英语短句"}},
-        {"词展", {"全屏词展", "桌面词展"}}}
+        {"词展", {"全屏词展", "桌面词展"}},
+        {"娱乐", {"成语接龙", "名句配对", "五词魔方", "衔尾相随", "词句考场", "词句竞猜"}},
+        {"娱乐\成语接龙", {"环形接龙", "直线接龙"}}}
 
     ''' <summary>
     ''' 选择树节点：确定查询方式 CxFs 和 treePath，载入子节点，开始浏览或等待输入
@@ -116,8 +118,10 @@ Partial Public Class FormNet
         treePath = node.FullPath.Split("\"c)
         Dim lvl As Byte = NodeLevel(node)
         Dim fs As String = treePath(0)
+        If fs = "娱乐" AndAlso treePath.Length > 1 Then fs = treePath(1)
         If fs <> CxFs Then
             AutoSaveCmpz()
+            ZjLockYN = True
             FormGame.ylYN = False
             ComBox.Visible = False
             DrawSpaceGrid(30, False)
@@ -194,6 +198,39 @@ Partial Public Class FormNet
                     mnuText.Text = "读远程资源失败！"
                 End If
                 MeGame.WebBrowser1.Visible = False
+            Case "成语接龙"
+                If GetArrData(Szcy, DirPath & "data\hzck.mdb", "hzck", "select CM from hzck where ( instr(CM,'，' ) = 0 and len(CM)=4 and FL2='C' and FL3='C'  )") AndAlso GetBcfCysz(New Collection, True) Then
+                    ReDim WordInfor(Bcfsz.Count - 1, 10)
+                    For i As Integer = 0 To Bcfsz.Count - 1
+                        WordInfor(i, 2) = Bcfsz(i + 1)
+                    Next
+                    DrawSpaceGrid(Bcfsz.Count - 1, False)
+                    WriteChToGrid(0, CShort(Bcfsz.Count), Nothing)
+                End If
+                ComBox.Items.Clear()
+                ComBox.Items.AddRange(New String() {"4", "6", "8", "10", "15", "20", "30"})
+                ComBox.Text = ComBox.Items(If(node.Text = "直线接龙", 1, 0))
+                ComBox.Visible = True
+                DownSjMusic()
+                GetFocus("请输入表格中的起始字，后加 h 环形接龙或 x 直线接龙！")
+            Case "名句配对"
+                CloseFocus()
+                ComBox.Items.Clear()
+                ComBox.Items.AddRange(New String() {"八字句", "10字句", "14字句", "任意句"})
+                ComBox.Text = "八字句"
+                ComBox.Visible = True
+                MeGame.WebBrowser1.Visible = False
+                FormGame.StartMjpd()
+            Case "五词魔方"
+                CloseFocus()
+                If GetArrData(Szcy, DirPath & "data\hzck.mdb", "hzck", "select CM from hzck where ( instr(CM,'，' ) = 0 and len(CM)=4 and FL2='C' and FL3='C'  )") Then
+                    MeGame.WebBrowser1.Visible = False
+                    FormGame.StartCymf()
+                End If
+            Case "衔尾相随"
+                CloseFocus()
+                MeGame.WebBrowser1.Visible = False
+                FormGame.StartXwxs()
             Case "收藏本"
                 CloseFocus()
                 Dim lines() As String = Nothing
@@ -227,6 +264,7 @@ Partial Public Class FormNet
             Case "音乐词展"
                 MyPlay.URL = WordInfor(e.RowIndex, 0)
                 Word.cm = CStr(v)
+                ZjLockYN = True
                 FormGame.srcBitmap = Nothing
                 ReaderGc()
                 MjpdNo = 3
@@ -403,7 +441,23 @@ Partial Public Class FormNet
     Private Sub RichTextBox1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RichTextBox1.TextChanged
         If mnuScbPj.Checked Then
             File.WriteAllText(CStr(RichTextBox1.Tag), RichTextBox1.Text, System.Text.Encoding.Default)
+        ElseIf CxFs = "成语接龙" AndAlso RichTextBox1.Text = CyjlStr Then
+            '接龙完成：恢复光标和表格，把接龙画到多媒体窗口上
+            Cursor = Cursors.Arrow
+            MeGame.Cursor = Cursors.Arrow
+            DataGridView1.Enabled = True
+            MeGame.rnuBjzm.Enabled = True
+            FormGame.srcBitmap = DrawLjWord(CyjlStr)
+            MeGame.WebBrowser1.Visible = False
+            ZjLockYN = False
         End If
+    End Sub
+
+    ''' <summary>
+    ''' 下拉框：名句配对换级别重开一组
+    ''' </summary>
+    Private Sub ComBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComBox.SelectedIndexChanged
+        If CxFs = "名句配对" AndAlso FormGame.jlMj IsNot Nothing Then FormGame.StartMjpd()
     End Sub
 
     Private Sub RichTextBox1_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles RichTextBox1.MouseMove

@@ -2138,7 +2138,22 @@ nextmp:
     End Function
 
     Public Function DrawLjWord(ByVal strWord As String) As Bitmap
-
+        '接龙的词一行四个，用箭头相连
+        Dim words() As String = strWord.Trim(","c).Split(","c)
+        Dim sb As New StringBuilder
+        For i As Integer = 0 To words.Length - 1
+            sb.Append(words(i))
+            If i < words.Length - 1 Then sb.Append(If(i Mod 4 = 3, "→" & vbCrLf, "→"))
+        Next
+        Dim wzFont As New Font("隶书", 24, FontStyle.Bold)
+        Dim size As SizeF = GetWordSize(sb.ToString, wzFont)
+        Dim bmp As New Bitmap(CInt(size.Width) + 20, CInt(size.Height) + 20)
+        Using g As Graphics = Graphics.FromImage(bmp)
+            g.FillRectangle(New SolidBrush(Color.FromArgb(120, 0, 0, 80)), 0, 0, bmp.Width, bmp.Height)
+            g.DrawString(sb.ToString, wzFont, Brushes.Black, 11, 11)
+            g.DrawString(sb.ToString, wzFont, Brushes.Yellow, 10, 10)
+        End Using
+        Return bmp
     End Function
 
     '将中文字绘制成3维文字

@@ -7,6 +7,8 @@ Imports telvivik
 ''' </summary>
 Public Module RunningApp
     Private started As Boolean
+    ''' <summary>The main window's title once the start had finished.</summary>
+    Public StartTitle As String
 
     ''' <summary>A fresh run folder: the built program, its data and the empty folders, as the build leaves them.</summary>
     Public Function NewRunFolder() As String
@@ -50,6 +52,7 @@ Public Module RunningApp
         Dim splash As New FormMain
         splash.Show()
         Pump(Function() MeNet.Visible AndAlso MeNet.Text.EndsWith("试用版"), 60)
+        StartTitle = MeNet.Text
     End Sub
 
     ''' <summary>Runs the windows' messages until the condition holds; False when the time runs out first.</summary>

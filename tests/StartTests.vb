@@ -6,7 +6,7 @@ Public Class StartTests
     <Fact>
     Public Sub StartReadsTheSiteAndShowsTheMainWindow()
         Start()
-        Assert.Equal("清词丽句 V3.0 - 试用版", FormTitle)   'the title RegCheck gave the main window at the start
+        Assert.Equal("清词丽句 V3.0 - 试用版", StartTitle)
         Assert.Equal("FILE_PASSWORD", YSMM)
         Assert.Equal(16, MeNet.TreeView1.Nodes.Count)
         Assert.Equal("音码", MeNet.TreeView1.Nodes(0).Text)

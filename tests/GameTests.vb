@@ -1,0 +1,96 @@
+Imports telvivik
+
+''' <summary>The word games in MeGame, started from their tree nodes and played to their end with clicks where ShowDmt draws.</summary>
+Public Class GameTests
+    Public Sub New()
+        Start()
+    End Sub
+
+    Private Shared Sub Press(ByVal x As Integer, ByVal y As Integer, Optional ByVal moveTo As Point? = Nothing)
+        Dim t As Type = GetType(Control)
+        Dim f As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        t.GetMethod("OnMouseDown", f).Invoke(MeGame, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+        If moveTo.HasValue Then t.GetMethod("OnMouseMove", f).Invoke(MeGame, {New MouseEventArgs(MouseButtons.Left, 0, moveTo.Value.X, moveTo.Value.Y, 0)})
+        t.GetMethod("OnMouseUp", f).Invoke(MeGame, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub PressTile(ByVal pc As Integer)
+        Press(FormGame.ylWz(pc, 0) + 40, FormGame.ylWz(pc, 1) + 40)
+    End Sub
+
+    <Fact>
+    Public Sub FiveWordCubeIsSolvedBySwappingTiles()
+        PickNode("娱乐\五词魔方")
+        Assert.Equal("五词魔方", MeGame.Text)
+        Assert.True(PartLockYN)
+        Dim swaps As Integer = 0
+        For k As Integer = 0 To 15
+            Dim j As Integer = Enumerable.Range(0, 16).First(Function(i) CInt(WordInfor(i, 1)) = k)
+            If j <> k Then
+                Press(110 + (k Mod 4) * 52 + 25, 140 + (k \ 4) * 52 + 25)
+                Assert.Equal("h", WordInfor(k, 3))
+                Press(110 + (j Mod 4) * 52 + 25, 140 + (j \ 4) * 52 + 25)
+                swaps += 1
+            End If
+        Next
+        Assert.Equal(swaps, FormGame.cymfBqs)
+        Assert.False(PartLockYN)
+        Dim before As Integer = FormGame.ylCjb.Count
+        Assert.True(Pump(Function() FormGame.ylCjb.Count > before, 5))
+        Press(10, 95)   '重新开始
+        Assert.True(PartLockYN)
+        Assert.Equal(0, FormGame.cymfBqs)
+    End Sub
+
+    <Fact>
+    Public Sub FamousLinesArePairedRoundTheRing()
+        PickNode("娱乐\名句配对")
+        Dim rounds As Integer = FormGame.ylCjb.Count
+        Assert.True(Pump(Function() FormGame.ylWz(9, 0) <> 0, 5), "ring drawn")
+        Dim wrong As Integer = Enumerable.Range(0, 10).First(Function(pc) FormGame.ylWz(pc, 2) <> MjpdNo)
+        PressTile(wrong)
+        Assert.Equal(1, FormGame.clickJs)
+        For n As Integer = 1 To 10
+            Dim right As Integer = Enumerable.Range(0, 10).First(Function(pc) FormGame.ylWz(pc, 2) = MjpdNo AndAlso FormGame.ylWz(pc, 3) >= 100)
+            PressTile(right)
+        Next
+        Assert.False(ForeLockYN)
+        Assert.True(Pump(Function() FormGame.ylCjb.Count > rounds, 5), "round scored")
+        Assert.False(String.IsNullOrEmpty(FormGame.yxjb))
+        Press(10, 50)   '下一组
+        Assert.True(ForeLockYN)
+    End Sub
+
+    <Fact>
+    Public Sub ChainRingIsClickedInOrderOrFails()
+        PickNode("娱乐\衔尾相随")
+        Assert.Equal(15, CyjlStr.Length)
+        Assert.True(Pump(Function() FormGame.ylWz(14, 0) <> 0, 5))
+        For k As Integer = 0 To 14
+            PressTile(Enumerable.Range(0, 15).First(Function(pc) CInt(FormGame.jlMj(pc, 1)) = k))
+        Next
+        Assert.Equal(888S, FormGame.clickJs)
+        Press(10, 15)   '重来
+        Assert.Equal(0S, FormGame.clickJs)
+        Assert.True(Pump(Function() FormGame.ylWz(14, 0) <> 0, 5))
+        PressTile(Enumerable.Range(0, 15).First(Function(pc) CInt(FormGame.jlMj(pc, 1)) = 3))
+        Assert.Equal(20000S, FormGame.clickJs)
+    End Sub
+
+    <Fact>
+    Public Sub IdiomChainRingIsBuiltFromAStartCharacterAndCanBeDragged()
+        PickNode("娱乐\成语接龙\环形接龙")
+        Assert.Contains("一", GridWords())
+        Search("一h")
+        Assert.Contains("一心一意,", CyjlStr)
+        Assert.Equal(5, CyjlStr.Trim(","c).Split(","c).Length)
+        Assert.Equal(CyjlStr, MeNet.RichTextBox1.Text)
+        Assert.NotNull(FormGame.srcBitmap)
+        Assert.False(ZjLockYN)
+        Assert.True(MeNet.DataGridView1.Enabled)
+        Press(10, 10, New Point(60, 40))
+        Dim x0 As Integer = CInt(GetType(FormGame).GetField("x0", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(MeGame))
+        Assert.Equal(50, x0 - CInt(GetType(FormGame).GetField("xi", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(MeGame)) + 50)
+    End Sub
+End Class
