@@ -5,6 +5,8 @@ Partial Public Class FormGame
     ''' </summary>
     Private Sub GameClick(ByVal p As Point)
         Select Case CxFs
+            Case "词句考场"
+                ZjcsClick(p)
             Case "五词魔方"
                 If Hit(p, 5, 90) Then
                     StartCymf()
@@ -60,6 +62,30 @@ Partial Public Class FormGame
                     Next
                 End If
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' 词句考场：点甲乙丙丁作答，点“下一题”换题
+    ''' </summary>
+    Private Sub ZjcsClick(ByVal p As Point)
+        Dim showW As Integer = DisplayRectangle.Width, showH As Integer = DisplayRectangle.Height
+        If New Rectangle(showW - 130, showH - 45, 120, 40).Contains(p) Then
+            MjpdNo = If(MjpdNo < UBound(jlMj), MjpdNo + 1, 0)
+            zjcsSelect = 0
+            startTime = Now
+        ElseIf zjcsSelect = 0 Then
+            For k As Integer = 0 To 3
+                If New Rectangle(70 + k * (showW - 140) \ 4, 215, 40, 200).Contains(p) Then
+                    If jlMj(MjpdNo, k + 1) = jlMj(MjpdNo, 5) Then
+                        zjcsSelect = 1
+                        yxjf += 2
+                    Else
+                        zjcsSelect = -1
+                    End If
+                    Exit For
+                End If
+            Next
+        End If
     End Sub
 
     Private Shared Function Hit(ByVal p As Point, ByVal x As Integer, ByVal y As Integer) As Boolean

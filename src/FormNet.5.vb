@@ -123,6 +123,7 @@ Partial Public Class FormNet
             AutoSaveCmpz()
             ZjLockYN = True
             FormGame.ylYN = False
+            MeGame.Text = "多媒体窗口"
             ComBox.Visible = False
             DrawSpaceGrid(30, False)
         End If
@@ -231,6 +232,24 @@ Partial Public Class FormNet
                 CloseFocus()
                 MeGame.WebBrowser1.Visible = False
                 FormGame.StartXwxs()
+            Case "词句考场"
+                CloseFocus()
+                CxFs = "试题"
+                MeGame.WebBrowser1.Visible = False
+                MeImg.WebBrowser1.Navigate(MYNET & "telvivik/cst/st.htm")
+            Case "词句竞猜"
+                If DataSeek(DirPath & "data\fyzb.mdb", "fyzb", "select CM,PY,CY from fyzb") Then
+                    ReDim WordInfor(MdbTable.Rows.Count - 1, 10)
+                    For i As Integer = 0 To MdbTable.Rows.Count - 1
+                        WordInfor(i, 1) = MdbTable.Rows(i)(0).ToString
+                        WordInfor(i, 2) = MdbTable.Rows(i)(1).ToString
+                        WordInfor(i, 3) = MdbTable.Rows(i)(2).ToString
+                    Next
+                    DrawSpaceGrid(MdbTable.Rows.Count - 1, False)
+                    WriteChToGrid(0, CShort(MdbTable.Rows.Count), Nothing)
+                End If
+                MeGame.WebBrowser1.Visible = False
+                GetFocus("先点表格中的拼音，再输入拼音首字母或词语！")
             Case "收藏本"
                 CloseFocus()
                 Dim lines() As String = Nothing
@@ -261,6 +280,13 @@ Partial Public Class FormNet
                 ShowWord(CStr(v), "", "")
             Case "英语"
                 ShowEnglish(e.RowIndex, CStr(v))
+            Case "词句竞猜"
+                TextLockYN = True
+                Word.cm = ""
+                Word.py = ""
+                Word.cy = "【提示】" & WordInfor(e.RowIndex, 3)
+                TextLockYN = False
+                ZjLockYN = False
             Case "音乐词展"
                 MyPlay.URL = WordInfor(e.RowIndex, 0)
                 Word.cm = CStr(v)
@@ -454,10 +480,14 @@ Partial Public Class FormNet
     End Sub
 
     ''' <summary>
-    ''' 下拉框：名句配对换级别重开一组
+    ''' 下拉框：名句配对换级别重开一组，词句考场换一套试题
     ''' </summary>
     Private Sub ComBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComBox.SelectedIndexChanged
         If CxFs = "名句配对" AndAlso FormGame.jlMj IsNot Nothing Then FormGame.StartMjpd()
+        If CxFs = "词句考场" Then   '换一套试题
+            CxFs = "试题"
+            MeImg.WebBrowser1.Navigate(MYNET & "telvivik/cst/st.htm")
+        End If
     End Sub
 
     Private Sub RichTextBox1_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles RichTextBox1.MouseMove

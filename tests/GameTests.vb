@@ -23,7 +23,8 @@ Public Class GameTests
     Public Sub FiveWordCubeIsSolvedBySwappingTiles()
         PickNode("娱乐\五词魔方")
         Assert.Equal("五词魔方", MeGame.Text)
-        Assert.True(PartLockYN)
+        Assert.True(PartLockYN, "playing")
+        Dim before As Integer = FormGame.ylCjb.Count
         Dim swaps As Integer = 0
         For k As Integer = 0 To 15
             Dim j As Integer = Enumerable.Range(0, 16).First(Function(i) CInt(WordInfor(i, 1)) = k)
@@ -36,10 +37,9 @@ Public Class GameTests
         Next
         Assert.Equal(swaps, FormGame.cymfBqs)
         Assert.False(PartLockYN)
-        Dim before As Integer = FormGame.ylCjb.Count
-        Assert.True(Pump(Function() FormGame.ylCjb.Count > before, 5))
+        Assert.True(Pump(Function() FormGame.ylCjb.Count > before, 5), "scored")
         Press(10, 95)   '重新开始
-        Assert.True(PartLockYN)
+        Assert.True(PartLockYN, "restarted")
         Assert.Equal(0, FormGame.cymfBqs)
     End Sub
 
@@ -76,6 +76,45 @@ Public Class GameTests
         Assert.True(Pump(Function() FormGame.ylWz(14, 0) <> 0, 5))
         PressTile(Enumerable.Range(0, 15).First(Function(pc) CInt(FormGame.jlMj(pc, 1)) = 3))
         Assert.Equal(20000S, FormGame.clickJs)
+    End Sub
+
+    <Fact>
+    Public Sub GuessingTakesTheInitialsOrTheWord()
+        PickNode("娱乐\词句竞猜")
+        Assert.Equal("shǒu zhū dài tù", GridWords()(0))
+        ClickRow(0)
+        Assert.Equal("【提示】比喻死守狭隘经验，不知变通。", Word.cy)
+        Search("szdd")
+        Assert.False(ZjLockYN)
+        Assert.NotEqual("守株待兔", Word.cm)
+        Search("SZDT")
+        Assert.Equal("守株待兔", Word.cm)
+        Assert.True(ZjLockYN)
+        ClickRow(1)
+        Search("画蛇添足")
+        Assert.Equal("huà shé tiān zú", Word.py)
+    End Sub
+
+    <Fact>
+    Public Sub ExamQuestionsAreAnsweredAndTurned()
+        PickNode("娱乐\词句考场")
+        Assert.True(Pump(Function() CxFs = "词句考场", 10))
+        Assert.Equal(49, UBound(FormGame.jlMj))
+        Assert.Equal(10, MeNet.ComBox.Items.Count)
+        Dim w As Integer = MeGame.DisplayRectangle.Width
+        Dim right As Integer = Enumerable.Range(0, 4).First(Function(k) FormGame.jlMj(MjpdNo, k + 1) = FormGame.jlMj(MjpdNo, 5))
+        Dim score As Single = FormGame.yxjf
+        Press(70 + right * (w - 140) \ 4 + 10, 260)
+        Assert.Equal(1, FormGame.zjcsSelect)
+        Assert.Equal(score + 2, FormGame.yxjf)
+        Dim n As Integer = MjpdNo
+        Press(w - 100, MeGame.DisplayRectangle.Height - 30)
+        Assert.Equal(n + 1, MjpdNo)
+        Assert.Equal(0, FormGame.zjcsSelect)
+        Press(70 + ((right + 1) Mod 4) * (w - 140) \ 4 + 10, 260)
+        Assert.Equal(If(FormGame.jlMj(MjpdNo, (right + 1) Mod 4 + 1) = FormGame.jlMj(MjpdNo, 5), 1, -1), FormGame.zjcsSelect)
+        MeNet.ComBox.Text = "试题2"
+        Assert.True(Pump(Function() CxFs = "词句考场" AndAlso FormGame.zjcsSelect = 0, 10))
     End Sub
 
     <Fact>
