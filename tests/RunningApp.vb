@@ -23,6 +23,7 @@ Public Module RunningApp
                 File.Copy(f, Path.Combine(dir, rel), True)
             End If
         Next
+        Process.Start("ln", "-sfn tempImg " & Path.Combine(dir, "tempimg")).WaitForExit()   'as the build leaves it
         Return dir
     End Function
 

@@ -60,6 +60,10 @@ Module Site
             type = "text/html; charset=gb2312"
             Return Encoding.GetEncoding("gb2312").GetBytes(ImageSearch(u))
         End If
+        If u.Host.ToLower = "image.baidu.com" AndAlso p = "detail" Then   'a picture's page: the picture's address in quotes
+            type = "text/html; charset=utf-8"
+            Return Encoding.UTF8.GetBytes("<html><body><img src=""http://image.baidu.com/img/" & Uri.UnescapeDataString(u.Query.Substring(u.Query.IndexOf("img=") + 4)) & """></body></html>")
+        End If
         If u.Host.ToLower = "dict.baidu.com" AndAlso p = "s" Then p = QueryWord(u, "wd") & ".htm"   'the dictionary page of the word
         Dim file As String = Path.Combine(Path.Combine(root, u.Host.ToLower), p)
         If p = "" OrElse Directory.Exists(file) Then file = Path.Combine(file, "index.htm")
@@ -79,6 +83,7 @@ Module Site
         Dim sb As New StringBuilder("<html><body>")
         If found.Length = 0 Then Return sb.Append("百度一下，找到相关图片0张</body></html>").ToString
         sb.Append("看看输入的文字是否有误")
+        Dim links As New StringBuilder, n As Integer = 0
         For Each f As String In found
             Dim tokens As New List(Of String) From {"http://image.baidu.com/img/" & Path.GetFileName(f)}
             tokens.AddRange(Enumerable.Repeat(",", 13))
@@ -89,8 +94,11 @@ Module Site
             tokens.AddRange({"filesize", ":", CStr(New FileInfo(f).Length \ 1024)})
             tokens.AddRange(Enumerable.Repeat(",", 40))
             sb.Append("""").Append(String.Join("""", tokens))
+            links.Append("<a href=""http://image.baidu.com/detail?img=" & Uri.EscapeDataString(Path.GetFileName(f)) & """>pn:'" & n & "' " & Path.GetFileName(f) & "</a><br>")
+            n += 1
         Next
-        Return sb.Append("""，共为您找到相关图片" & found.Length & "张</body></html>").ToString
+        sb.Append("""，共为您找到相关图片" & found.Length & "张<br>")
+        Return sb.Append(links.ToString).Append("相关搜索</body></html>").ToString
     End Function
 
     ''' <summary>The value of a query parameter, %-decoded as GB2312 (the program's encoding for Chinese words).</summary>
