@@ -71,8 +71,9 @@ Namespace Global.System.Windows.Forms
             RaiseEvent DocumentCompleted(Me, New WebBrowserDocumentCompletedEventArgs(mDocument.Url))
         End Sub
 
-        ''' <summary>The page's charset from the header or the meta tag; UTF-8 when none is named.</summary>
+        ''' <summary>The page's charset: a byte order mark first, as a browser takes it, then the header or the meta tag; UTF-8 when none is named.</summary>
         Private Shared Function Decode(ByVal data() As Byte, ByVal contentType As String) As String
+            If data.Length >= 3 AndAlso data(0) = &HEF AndAlso data(1) = &HBB AndAlso data(2) = &HBF Then Return Global.System.Text.Encoding.UTF8.GetString(data, 3, data.Length - 3)
             Dim charset As String = Nothing
             If contentType IsNot Nothing AndAlso contentType.ToLower.Contains("charset=") Then charset = contentType.Substring(contentType.ToLower.IndexOf("charset=") + 8).Split(";"c)(0).Trim
             If charset Is Nothing Then

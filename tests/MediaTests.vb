@@ -20,8 +20,31 @@ Public Class MediaTests
         Assert.True(Pump(Function() BackImg IsNot before, 10))
         Assert.Equal(MeGame.DisplayRectangle.Width, BackImg.Width)
         Assert.True(File.Exists(BackImgBdPath))
+        WhileModal(Sub() MeImg.mnuPzgx.PerformClick(), Sub(f) f.Close())   '保存
+        Dim tif As String = DirPath & "image/" & Word.ID & ".tif"
+        Assert.True(File.Exists(tif))
+        Dim refused As String = Nothing
+        WhileModal(Sub() MeImg.mnuUp.PerformClick(), Sub(f)
+                                                          refused = f.Text
+                                                          f.Close()
+                                                      End Sub)
+        Assert.Equal("提示", refused)   '因故不能上传! (unregistered), not the upload window
+        MeImg.mnuSy_zwjd.PerformClick()                                    '声音 → 中文歌典
+        Assert.True(Pump(Function() MeImg.WebBrowser1.ReadyState = WebBrowserReadyState.Complete AndAlso MeImg.WebBrowser1.Controls.OfType(Of LinkLabel).Any(Function(l) l.Text = "赛马.wma"), 10))
+        Dim song As LinkLabel = MeImg.WebBrowser1.Controls.OfType(Of LinkLabel).First(Function(l) l.Text = "赛马.wma")
+        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(song, {New LinkLabelLinkClickedEventArgs(song.Links(0))})
+        Assert.Equal("http://www.music-site.example/AutoMv\music\赛马.wma", MeNet.MyPlay.URL)
+        WhileModal(Sub() MeImg.mnuSyl.PerformClick(), Sub(f) f.Close())    '删音乐
+        Assert.Null(MeNet.MyPlay.URL)
         MeImg.Close()
         Assert.False(MeNet.mnuCqbj.Checked)
         Assert.Equal(0, MeNet.Top)
+        ClickRow(1)
+        ClickRow(0)                                                          'the saved scene comes back with the word
+        Assert.True(MeNet.mnuDele.Enabled)
+        Assert.Equal("安居乐业", Word.cm)
+        Assert.Equal(1024, BackImg.Width)   'the picture taken above, read back from the scene
+        WhileModal(Sub() MeNet.mnuDele.PerformClick(), Sub(f) f.Controls.OfType(Of Button).First.PerformClick())   '删除当前配置: 是
+        Assert.False(File.Exists(tif))
     End Sub
 End Class
