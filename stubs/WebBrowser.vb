@@ -154,10 +154,13 @@ Namespace Global.System.Windows.Forms
             InnerHtml = inner
         End Sub
 
+        ''' <summary>An attribute's value; href and src come back as absolute addresses, as a browser gives them (a local path as file:///).</summary>
         Public Function GetAttribute(ByVal name As String) As String
             Dim m As Match = Regex.Match(attributes, "\b" & name & "\s*=\s*(""([^""]*)""|'([^']*)'|([^\s>]+))", RegexOptions.IgnoreCase)
             If Not m.Success Then Return ""
-            Return m.Groups(2).Value & m.Groups(3).Value & m.Groups(4).Value
+            Dim v As String = m.Groups(2).Value & m.Groups(3).Value & m.Groups(4).Value
+            If (name.ToLower = "href" OrElse name.ToLower = "src") AndAlso (v.StartsWith("/") OrElse v Like "?:\*") Then v = "file:///" & v.Replace("\", "/").TrimStart("/"c)
+            Return v
         End Function
 
         Public ReadOnly Property InnerText() As String

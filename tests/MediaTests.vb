@@ -31,6 +31,7 @@ Public Class MediaTests
         Assert.Equal("提示", refused)   '因故不能上传! (unregistered), not the upload window
         MeImg.mnuSy_zwjd.PerformClick()                                    '声音 → 中文歌典
         Assert.True(Pump(Function() MeImg.WebBrowser1.ReadyState = WebBrowserReadyState.Complete AndAlso MeImg.WebBrowser1.Controls.OfType(Of LinkLabel).Any(Function(l) l.Text = "赛马.wma"), 10))
+        Pump(Function() False, 0.2)
         Dim song As LinkLabel = MeImg.WebBrowser1.Controls.OfType(Of LinkLabel).First(Function(l) l.Text = "赛马.wma")
         GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(song, {New LinkLabelLinkClickedEventArgs(song.Links(0))})
         Assert.Equal("http://www.music-site.example/AutoMv\music\赛马.wma", MeNet.MyPlay.URL)
@@ -46,5 +47,24 @@ Public Class MediaTests
         Assert.Equal(1024, BackImg.Width)   'the picture taken above, read back from the scene
         WhileModal(Sub() MeNet.mnuDele.PerformClick(), Sub(f) f.Controls.OfType(Of Button).First.PerformClick())   '删除当前配置: 是
         Assert.False(File.Exists(tif))
+    End Sub
+
+    <Fact>
+    Public Sub CategoryPageShowsTheCatalogueThumbnailsAndTakesOne()
+        PickNode("音码\A")
+        ClickRow(0)
+        WhileModal(Sub() MeNet.mnuCqbj.PerformClick(), Sub(f) f.Close())
+        Assert.True(Pump(Function() MeImg.Visible AndAlso MeImg.WebBrowser1.ReadyState = WebBrowserReadyState.Complete, 10))
+        MeImg.mnuJgtk.PerformClick()                                        '景观 → 天空
+        Dim thumb As LinkLabel = Nothing
+        Assert.True(Pump(Function()
+                             thumb = MeImg.WebBrowser1.Controls.OfType(Of LinkLabel).FirstOrDefault(Function(l) CStr(l.Tag.InnerHtml).Contains("imageslt/BJJTK_"))
+                             Return thumb IsNot Nothing AndAlso MeImg.WebBrowser1.ReadyState = WebBrowserReadyState.Complete
+                         End Function, 10))
+        Dim before As Bitmap = BackImg
+        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(thumb, {New LinkLabelLinkClickedEventArgs(thumb.Links(0))})
+        Assert.True(Pump(Function() BackImg IsNot before, 10))
+        Assert.Equal(MeGame.DisplayRectangle.Width, BackImg.Width)
+        MeImg.Close()
     End Sub
 End Class
