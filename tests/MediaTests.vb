@@ -67,4 +67,48 @@ Public Class MediaTests
         Assert.Equal(MeGame.DisplayRectangle.Width, BackImg.Width)
         MeImg.Close()
     End Sub
+
+    <Fact>
+    Public Sub EffectsTextAndForegroundTools()
+        PickNode("音码\A")
+        ClickRow(0)
+        WhileModal(Sub() MeNet.mnuCqbj.PerformClick(), Sub(f) f.Close())
+        Assert.True(Pump(Function() MeImg.Visible AndAlso MeImg.WebBrowser1.ReadyState = WebBrowserReadyState.Complete, 10))
+        MeImg.mnuComb.Text = "淡入"
+        Assert.Equal(BackMoveWayLb.淡入, BackMoveWay)
+        MeImg.mnuComb2.Text = "飞叶"
+        Assert.True(PartImgSz.Length >= 2)
+        Assert.False(PartLockYN)
+        MeImg.mnuComb2.Text = "下雪"
+        Assert.Equal(PartWay.snow, PartName)
+        MeImg.mnuJs.PerformClick()
+        Assert.Equal(Word.cy, MeImg.TextBox1.Text)
+        MeImg.TextBox1.Text = "安定地生活。"
+        WhileModal(Sub() MeImg.ButtonWc.PerformClick(), Sub(f) f.Close())
+        Assert.Equal("安定地生活。", Word.cy)
+        MeImg.mnuYhxx.PerformClick()
+        MeImg.TextBox1.Text = "用户：张三"
+        WhileModal(Sub() MeImg.ButtonWc.PerformClick(), Sub(f) f.Close())
+        Assert.Equal("用户：张三", Word.userName)
+        MeImg.mnuBjQj.Text = "前景"
+        Dim picture As String = Path.Combine(Directory.GetCurrentDirectory, "myImage", "前景.png")
+        Call New Bitmap(64, 64).Save(picture)
+        WhileModal(Sub() MeImg.mnuBjt.PerformClick(), Sub(f) OpenAs(f, picture))   '其它图 → 本机图
+        Assert.Equal(64, ForeImg.Width)
+        MeImg.mnuQjzbj.PerformClick()                                     '前景转背景
+        Assert.Null(ForeImg)
+        Assert.Equal(64, BackImg.Width)
+        MeImg.mnuBjQj.Text = "背景"
+        MeImg.Close()
+    End Sub
+
+    Private Shared Sub OpenAs(ByVal dialog As Form, ByVal file As String)
+        Dim all = Enumerate(dialog)
+        all.OfType(Of ComboBox)().Where(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Last.Text = file
+        all.OfType(Of Button)().First(Function(b) b.DialogResult = DialogResult.OK OrElse b.Text.Contains("Open")).PerformClick()
+    End Sub
+
+    Private Shared Function Enumerate(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(Enumerate(x)))
+    End Function
 End Class
