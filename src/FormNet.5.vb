@@ -82,6 +82,9 @@ Partial Public Class FormNet
         End
     End Sub
 
+    ''' <summary>四字成语（衔尾相随所用的同一批）：成语接龙和五词魔方的词库</summary>
+    Private Const IdiomSql As String = "select CM from hzck where ( instr(CM,'，' ) = 0 and len(CM)=4 and FL2='C' and FL3='C'  )"
+
     ''' <summary>
     ''' 各节点的子节点，键为节点的 FullPath
     ''' </summary>
@@ -200,7 +203,7 @@ Partial Public Class FormNet
                 End If
                 MeGame.WebBrowser1.Visible = False
             Case "成语接龙"
-                If GetArrData(Szcy, DirPath & "data\hzck.mdb", "hzck", "select CM from hzck where ( instr(CM,'，' ) = 0 and len(CM)=4 and FL2='C' and FL3='C'  )") AndAlso GetBcfCysz(New Collection, True) Then
+                If GetArrData(Szcy, DirPath & "data\hzck.mdb", "hzck", IdiomSql) AndAlso GetBcfCysz(New Collection, True) Then
                     ReDim WordInfor(Bcfsz.Count - 1, 10)
                     For i As Integer = 0 To Bcfsz.Count - 1
                         WordInfor(i, 2) = Bcfsz(i + 1)
@@ -224,7 +227,7 @@ Partial Public Class FormNet
                 FormGame.StartMjpd()
             Case "五词魔方"
                 CloseFocus()
-                If GetArrData(Szcy, DirPath & "data\hzck.mdb", "hzck", "select CM from hzck where ( instr(CM,'，' ) = 0 and len(CM)=4 and FL2='C' and FL3='C'  )") Then
+                If GetArrData(Szcy, DirPath & "data\hzck.mdb", "hzck", IdiomSql) Then
                     MeGame.WebBrowser1.Visible = False
                     FormGame.StartCymf()
                 End If
@@ -399,9 +402,7 @@ Partial Public Class FormNet
     ''' 分解：记录当前英语单词的分解
     ''' </summary>
     Private Sub mnuFj_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFj.Click
-        Dim f As New FormMain
-        f.Text = "英语单词分解"
-        f.ShowDialog()
+        OpenFormMain("英语单词分解")
     End Sub
 
     ''' <summary>
@@ -526,9 +527,7 @@ Partial Public Class FormNet
     ''' 注册：未注册时打开用户注册窗口
     ''' </summary>
     Private Sub mnuReg_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuReg.Click
-        Dim f As New FormMain
-        f.Text = "用户注册"
-        f.ShowDialog()
+        OpenFormMain("用户注册")
     End Sub
 
     ''' <summary>
@@ -555,13 +554,20 @@ Partial Public Class FormNet
         f.Show()
     End Sub
 
+    ''' <summary>
+    ''' FormMain 按标题作为对话框打开（关于、用户注册、英语单词分解）
+    ''' </summary>
+    Private Sub OpenFormMain(ByVal title As String)
+        Dim f As New FormMain
+        f.Text = title
+        f.ShowDialog()
+    End Sub
+
     Private Sub mnuExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuExit.Click
         Me.Close()
     End Sub
 
     Private Sub mnuAbout_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
-        Dim f As New FormMain
-        f.Text = "关于清词丽句"
-        f.ShowDialog()
+        OpenFormMain("关于清词丽句")
     End Sub
 End Class
