@@ -15,10 +15,7 @@ Module ModFunction
     Public Function ReadXml(ByVal xmlFile As String, ByVal key As String, ByVal attr As String) As String
         SyncLock XmlLock
             Try
-                Dim doc As New XmlDocument
-                Using fs As New FileStream(xmlFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-                    doc.Load(fs)
-                End Using
+                Dim doc As XmlDocument = LoadXml(xmlFile)
                 Dim node As XmlNode = doc.DocumentElement.SelectSingleNode(key)
                 If node Is Nothing OrElse node.Attributes(attr) Is Nothing Then Return ""
                 Return node.Attributes(attr).Value
@@ -34,10 +31,7 @@ Module ModFunction
     Public Function ModifyXml(ByVal xmlFile As String, ByVal key As String, ByVal attr As String, ByVal value As String) As Boolean
         SyncLock XmlLock
             Try
-                Dim doc As New XmlDocument
-                Using fs As New FileStream(xmlFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-                    doc.Load(fs)
-                End Using
+                Dim doc As XmlDocument = LoadXml(xmlFile)
                 Dim node As XmlElement = doc.DocumentElement.SelectSingleNode(key)
                 If node Is Nothing Then
                     node = doc.CreateElement(key)
@@ -52,6 +46,14 @@ Module ModFunction
                 Return False
             End Try
         End SyncLock
+    End Function
+
+    Private Function LoadXml(ByVal xmlFile As String) As XmlDocument
+        Dim doc As New XmlDocument
+        Using fs As New FileStream(xmlFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+            doc.Load(fs)
+        End Using
+        Return doc
     End Function
 
     ''' <summary>
