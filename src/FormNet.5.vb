@@ -36,6 +36,7 @@ Partial Public Class FormNet
             RichTextBox1.Text = "当前模式为纯文本模式"
         End If
         DrawSpaceGrid(30, False)
+        mnuText.TextBox.MinimumSize = mnuText.Size
         '树的根节点
         fill_treeleaf(New String() {"音码", "记录号", "词目", "词义", "字数", "句子", "叠字", "结构", "词性", "分类", "趣味", "英语", "收藏本", "娱乐", "词展", "音乐词展"}, 0)
         treePath = New String() {""}
@@ -362,6 +363,7 @@ Partial Public Class FormNet
                 GetYyLj(cell)
                 GetYyTgc(cell)
                 mnuFj.Enabled = True
+                LabelGxjg.Enabled = True
             Case "词缀"
                 Word.cm = cell
                 Word.py = ""
@@ -373,6 +375,7 @@ Partial Public Class FormNet
                 Word.py = ""
                 Word.cy = WordInfor(n, 1)
                 GetEngJz(n)
+                Hxdm = Nothing
         End Select
         Dim tif As String = DirPath & "image\" & cell & ".tif"
         If File.Exists(tif) AndAlso DmtmsYN = "DMT" Then

@@ -257,11 +257,11 @@ Module Sub_Main
                 Case "DMT"
 
                     DmtmsYN = "DMT"
+                    Word.ID = -1
+                    SjBackImg = My.Resources.telvivikFm0
+                    BackImg = My.Resources.telvivikFm0
+                    BackImg0 = BackImg
                     If NetLinkYN = True Then
-                        Word.ID = -1
-                        SjBackImg = My.Resources.telvivikFm0
-                        BackImg = My.Resources.telvivikFm0
-                        BackImg0 = BackImg
                         Sub_Main.PartImgDown = True
                     End If
                 Case "WB"

@@ -47,6 +47,16 @@ Public Class AppProcess
         Xdotool("key Return")
     End Sub
 
+    ''' <summary>Answers the next message boxes titled 友情提示, one after the other, with their first button.</summary>
+    Public Sub AnswerNotices(ByVal count As Integer)
+        For n As Integer = 1 To count
+            Dim box As String = WaitWindow("友情提示", 60)
+            Assert.NotNull(box)
+            Answer(box)
+            Thread.Sleep(1500)
+        Next
+    End Sub
+
     Private Function Windows() As String()
         Return Xdotool("search --onlyvisible --name .").Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries)
     End Function

@@ -93,6 +93,12 @@ Public Class DictionaryTests
         ClickOn(MeNet.LabelFy)
         Assert.Contains("【反义词】：", Word.cy)
         Assert.Contains("悲伤", Word.cy.Substring(Word.cy.IndexOf("【反义词】")))
+        ClickRow(GridWords().IndexOf("堂堂正正"))   'a word of no group
+        For Each label As Label In {MeNet.LabelJy, MeNet.LabelFy}
+            MeNet.mnuText.Text = ""
+            ClickOn(label)
+            Assert.Equal("没有查到数据！", MeNet.mnuText.Text)
+        Next
     End Sub
 
     <Fact>

@@ -39,6 +39,9 @@ Public Class EnglishTests
         PickNode("英语\句子\英语短句")
         Search("I ")
         Assert.Equal({"I am happy to see you.", "I like apple."}, GridWords().ToArray)
+        Hxdm = "import"
+        ClickRow(1)
+        Assert.Null(Hxdm)   'no same-root list under a sentence
     End Sub
 
     <Fact>
@@ -54,6 +57,11 @@ Public Class EnglishTests
         Assert.True(MeNet.mnuFj.Enabled)
         ClickRow(0)
         Assert.Equal("careful :  小心的；仔细的" & vbCrLf & "careless :  粗心的；不小心的" & vbCrLf, CyjlStr)
+        Search("book")
+        ClickRow(0)
+        Assert.True(MeNet.LabelGxjg.Enabled)
+        ClickOn(MeNet.LabelGxjg)
+        Assert.Equal("look  看；瞧" & vbCrLf & "cook  烹调；厨师" & vbCrLf, CyjlStr)
     End Sub
 
     <Fact>

@@ -47,6 +47,22 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub OfflineTheMainWindowOpensWhenTheUserGoesOn()
+        Dim proxy As String = Environment.GetEnvironmentVariable("http_proxy")
+        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:9")   'a closed port: no site
+        Try
+            Using app As New AppProcess()
+                app.AnswerNotices(3)   '网络可能不通…是否继续？是 → 下载文件【fyzb.db】失败！ → 【ckdz.db】
+                Assert.NotNull(app.WaitWindow("清词丽句 V3.0", 90))
+                Threading.Thread.Sleep(3000)
+                Assert.False(app.Proc.HasExited)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("http_proxy", proxy)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AnOlderDatabaseLabelTakesTheUpdatePackage()
         Dim folder As String = NewRunFolder()
         Dim config As String = Path.Combine(folder, "data", "config.xml")
@@ -54,12 +70,7 @@ Public Class StartTests
         ModifyXml(config, "版本号", "title", "2.0")
         File.Delete(Path.Combine(folder, "data", "hzck.db"))
         Using app As New AppProcess(folder)
-            For answer As Integer = 1 To 3   '升级程序？是 → 升级程序丢失 → 更新数据库？是
-                Dim question As String = app.WaitWindow("友情提示", 60)
-                Assert.NotNull(question)
-                app.Answer(question)
-                Threading.Thread.Sleep(1500)
-            Next
+            app.AnswerNotices(3)   '升级程序？是 → 升级程序丢失 → 更新数据库？是
             Assert.NotNull(app.WaitWindow("清词丽句 V3.0", 90))
         End Using
         Assert.Equal("5", ReadXml(config, "数据库标签", "title"))
