@@ -25,6 +25,7 @@ Public Class DownPartImg
                 tmpWQ.Timeout = 3000
                 tmpRes = tmpWQ.GetResponse
                 NetLeafImg(i) = New System.Drawing.Bitmap(tmpRes.GetResponseStream())
+                tmpRes.Close()
             Catch ex As Exception
             End Try
         Next i
@@ -150,6 +151,7 @@ Public Class DownPartImg
                     tmpWQ.Timeout = 3000
                     tmpRes = tmpWQ.GetResponse
                     netFlowerImgA(i) = New System.Drawing.Bitmap(tmpRes.GetResponseStream())
+                    tmpRes.Close()
                 Next i
                 tmpWQ.Abort()
                 tmpRes.Close()
@@ -190,6 +192,7 @@ Public Class DownPartImg
                     tmpWQ.Timeout = 3000
                     tmpRes = tmpWQ.GetResponse
                     webFlowerImgA(i) = New System.Drawing.Bitmap(tmpRes.GetResponseStream())
+                    tmpRes.Close()
                     ' Black backgrounds of the petal images become transparent.
                     webFlowerImgA(i).MakeTransparent(Color.Black)
                 Next i

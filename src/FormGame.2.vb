@@ -51,8 +51,17 @@ Partial Public Class FormGame
                                 If jlMj(k, 2) >= 1 Then done += 1
                             Next
                             If jlMj(pc, 2) >= 1 Then Exit For
-                            If CInt(jlMj(pc, 1)) = done Then
-                                jlMj(pc, 2) = "1"
+                            ' jlMj(k, 2) keeps the order of the clicks. The characters clicked so far and this one must run along
+                            ' the ring (CyjlStr read round) from the first character of one of its five words.
+                            Dim chain As String = ""
+                            For n As Integer = 1 To done
+                                For k As Integer = 0 To 14
+                                    If jlMj(k, 2) = n Then chain &= jlMj(k, 0)
+                                Next
+                            Next
+                            chain &= jlMj(pc, 0)
+                            If Enumerable.Range(0, 5).Any(Function(w) (CyjlStr & CyjlStr).Substring(w * 3, chain.Length) = chain) Then
+                                jlMj(pc, 2) = CStr(done + 1)
                                 If done = 14 Then clickJs = 888
                             Else
                                 clickJs = 20000

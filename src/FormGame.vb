@@ -488,7 +488,6 @@ Public Class FormGame
             Exit Sub
         End Try
         Dim sf As New StringFormat
-        sf.FormatFlags = StringFormatFlags.DirectionVertical
         Dim pzwj As String = DirPath & "data\config.xml"
         Dim sColor As String = ReadXml(pzwj, "文字颜色", "title")
         Dim fColor As Color = ColorStringToColor(sColor, False)
@@ -502,7 +501,7 @@ Public Class FormGame
             ' On a 1024-wide screen entry 1 is at x 1004 and entry 2 at 984. The index sits on top
             ' and the text starts at y 20.
             bmagic.DrawString((pc - 1).ToString, ziTi, tBrush, SCREEN_W - (ziTi.Size + 8) * pc, 0)
-            bmagic.DrawString(cjj(pc), ziTi, tBrush, SCREEN_W - (ziTi.Size + 8) * pc, ziTi.Size + 8, sf)
+            bmagic.DrawString(VerticalText(cjj(pc)), ziTi, tBrush, SCREEN_W - (ziTi.Size + 8) * pc, ziTi.Size + 8, sf)
         Next
         Try
             bitmap.Save(NativePath(saveImg), Imaging.ImageFormat.Bmp)   '在改变桌面背景之前须保存为bmp后缀名
@@ -1688,28 +1687,27 @@ GameDraw:
 
                         '*******************************************************************
                         Dim sf As New StringFormat
-                        sf.FormatFlags = StringFormatFlags.DirectionVertical
                         myBuffer.Graphics.FillRectangle(Brushes.Black, New Rectangle(75, 220, 35, 40))
                         myBuffer.Graphics.FillRectangle(Brushes.Red, New Rectangle(73, 218, 35, 40))
-                        myBuffer.Graphics.DrawString("甲" & vbCrLf & jlMj(MjpdNo, 1), New Font("黑体", 22, FontStyle.Bold), Brushes.Blue, 70, 215, sf)
-                        myBuffer.Graphics.DrawString("甲" & vbCrLf & jlMj(MjpdNo, 1), New Font("黑体", 22, FontStyle.Bold), Brushes.White, 70 + 1, 215 + 1, sf)
+                        myBuffer.Graphics.DrawString(VerticalText("甲" & vbCrLf & jlMj(MjpdNo, 1)), New Font("黑体", 22, FontStyle.Bold), Brushes.Blue, 70, 215, sf)
+                        myBuffer.Graphics.DrawString(VerticalText("甲" & vbCrLf & jlMj(MjpdNo, 1)), New Font("黑体", 22, FontStyle.Bold), Brushes.White, 70 + 1, 215 + 1, sf)
 
                         ' Options sit a quarter of showW-140 apart: at showW 900 the x positions
                         ' are 70, 260, 450 and 640.
                         myBuffer.Graphics.FillRectangle(Brushes.Black, New Rectangle(75 + (showW - 140) / 4, 220, 35, 40))
                         myBuffer.Graphics.FillRectangle(Brushes.Red, New Rectangle(73 + (showW - 140) / 4, 218, 35, 40))
-                        myBuffer.Graphics.DrawString("乙" & vbCrLf & jlMj(MjpdNo, 2), New Font("黑体", 22, FontStyle.Bold), Brushes.Blue, 70 + (showW - 140) / 4, 215, sf)
-                        myBuffer.Graphics.DrawString("乙" & vbCrLf & jlMj(MjpdNo, 2), New Font("黑体", 22, FontStyle.Bold), Brushes.White, 70 + (showW - 140) / 4 + 1, 215 + 1, sf)
+                        myBuffer.Graphics.DrawString(VerticalText("乙" & vbCrLf & jlMj(MjpdNo, 2)), New Font("黑体", 22, FontStyle.Bold), Brushes.Blue, 70 + (showW - 140) / 4, 215, sf)
+                        myBuffer.Graphics.DrawString(VerticalText("乙" & vbCrLf & jlMj(MjpdNo, 2)), New Font("黑体", 22, FontStyle.Bold), Brushes.White, 70 + (showW - 140) / 4 + 1, 215 + 1, sf)
 
                         myBuffer.Graphics.FillRectangle(Brushes.Black, New Rectangle(75 + (showW - 140) / 2, 220, 35, 40))
                         myBuffer.Graphics.FillRectangle(Brushes.Red, New Rectangle(73 + (showW - 140) / 2, 218, 35, 40))
-                        myBuffer.Graphics.DrawString("丙" & vbCrLf & jlMj(MjpdNo, 3), New Font("黑体", 22, FontStyle.Bold), Brushes.Blue, 70 + (showW - 140) / 2, 215, sf)
-                        myBuffer.Graphics.DrawString("丙" & vbCrLf & jlMj(MjpdNo, 3), New Font("黑体", 22, FontStyle.Bold), Brushes.White, 70 + (showW - 140) / 2 + 1, 215 + 1, sf)
+                        myBuffer.Graphics.DrawString(VerticalText("丙" & vbCrLf & jlMj(MjpdNo, 3)), New Font("黑体", 22, FontStyle.Bold), Brushes.Blue, 70 + (showW - 140) / 2, 215, sf)
+                        myBuffer.Graphics.DrawString(VerticalText("丙" & vbCrLf & jlMj(MjpdNo, 3)), New Font("黑体", 22, FontStyle.Bold), Brushes.White, 70 + (showW - 140) / 2 + 1, 215 + 1, sf)
 
                         myBuffer.Graphics.FillRectangle(Brushes.Black, New Rectangle(75 + 3 * (showW - 140) / 4, 220, 35, 40))
                         myBuffer.Graphics.FillRectangle(Brushes.Red, New Rectangle(73 + 3 * (showW - 140) / 4, 218, 35, 40))
-                        myBuffer.Graphics.DrawString("丁" & vbCrLf & jlMj(MjpdNo, 4), New Font("黑体", 22, FontStyle.Bold), Brushes.Blue, 70 + (3 * (showW - 140)) / 4, 215, sf)
-                        myBuffer.Graphics.DrawString("丁" & vbCrLf & jlMj(MjpdNo, 4), New Font("黑体", 22, FontStyle.Bold), Brushes.White, 70 + (3 * (showW - 140)) / 4 + 1, 215 + 1, sf)
+                        myBuffer.Graphics.DrawString(VerticalText("丁" & vbCrLf & jlMj(MjpdNo, 4)), New Font("黑体", 22, FontStyle.Bold), Brushes.Blue, 70 + (3 * (showW - 140)) / 4, 215, sf)
+                        myBuffer.Graphics.DrawString(VerticalText("丁" & vbCrLf & jlMj(MjpdNo, 4)), New Font("黑体", 22, FontStyle.Bold), Brushes.White, 70 + (3 * (showW - 140)) / 4 + 1, 215 + 1, sf)
                         Dim ndate As Date = Now
                         Dim res As System.TimeSpan = ndate.Subtract(startTime)
                         pyTemp = res.Seconds

@@ -190,6 +190,7 @@ Partial Public Class ImgBrows
                     "    每套试题50题，每题2分，每题限定时间一分钟，时间到自动进入下一题；鼠标只能在【甲乙丙丁】和【下一题】处可点击；换试题在主窗口底部的下拉列表框中选择。"
             '以上是为主窗口中的说明行设置内容。
             FormGame.zjcsSelect = 0   '当前试题编号。
+            MjpdNo = 0 : FormGame.yxjf = 0
             FormGame.startTime = Now   '开始做试题的当前时间
             ' Later page loads then fall through to the search-result branch.
             CxFs = "词句考场"

@@ -102,6 +102,13 @@ Module ModFunction
     End Function
 
     ''' <summary>
+    ''' 竖排的文字：每字一行，自上而下（libgdiplus 不画 StringFormatFlags.DirectionVertical 的文字）
+    ''' </summary>
+    Public Function VerticalText(ByVal text As String) As String
+        Return String.Join(vbCrLf, text.Replace(vbCrLf, "").Select(Function(c) c.ToString).ToArray)
+    End Function
+
+    ''' <summary>
     ''' 在中文标点后分行；maxLen 返回最长一行的字数，maxLine 返回换行的次数
     ''' </summary>
     Public Function WordToLine(ByVal text As String, ByRef maxLen As Short, ByRef maxLine As Short) As String

@@ -27,8 +27,12 @@ Public Module Win32
         End Try
     End Function
 
-    ''' <summary>user32: the Windows desktop is not here; the wallpaper path is kept by the caller's registry value. Answers success.</summary>
+    ''' <summary>user32: the Windows desktop is not here. As on Windows, SPI_SETDESKWALLPAPER with SPIF_UPDATEINIFILE keeps the new
+    ''' wallpaper's path in the user's Wallpaper value (HKCU\Control Panel\Desktop, in Mono's registry). Answers success.</summary>
     Public Function SystemParametersInfo(ByVal uAction As Integer, ByVal uParam As Integer, ByVal lpvParam As String, ByVal fuWinIni As Integer) As Integer
+        If uAction = SPI_SETDESKWALLPAPER AndAlso (fuWinIni And SPIF_UPDATEINIFILE) <> 0 Then
+            Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Control Panel\Desktop", "Wallpaper", lpvParam)
+        End If
         Return 1
     End Function
 

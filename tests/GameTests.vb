@@ -67,14 +67,17 @@ Public Class GameTests
         PickNode("娱乐\衔尾相随")
         Assert.Equal(15, CyjlStr.Length)
         Assert.True(Pump(Function() FormGame.ylWz(14, 0) <> 0, 5))
-        For k As Integer = 0 To 14
-            PressTile(Enumerable.Range(0, 15).First(Function(pc) CInt(FormGame.jlMj(pc, 1)) = k))
+        Dim ring As String = CyjlStr & CyjlStr
+        For k As Integer = 0 To 14   'by the characters, from the third word, the last tile of a repeated character first
+            Dim c As Char = ring(6 + k)
+            PressTile(Enumerable.Range(0, 15).Last(Function(pc) FormGame.jlMj(pc, 0) = c AndAlso FormGame.jlMj(pc, 2) = "0"))
         Next
         Assert.Equal(888S, FormGame.clickJs)
         Press(10, 15)   '重来
         Assert.Equal(0S, FormGame.clickJs)
         Assert.True(Pump(Function() FormGame.ylWz(14, 0) <> 0, 5))
-        PressTile(Enumerable.Range(0, 15).First(Function(pc) CInt(FormGame.jlMj(pc, 1)) = 3))
+        Dim starts As String = String.Concat(CyjlStr(0), CyjlStr(3), CyjlStr(6), CyjlStr(9), CyjlStr(12))
+        PressTile(Enumerable.Range(0, 15).First(Function(pc) Not starts.Contains(FormGame.jlMj(pc, 0))))
         Assert.Equal(20000S, FormGame.clickJs)
     End Sub
 
@@ -97,8 +100,11 @@ Public Class GameTests
 
     <Fact>
     Public Sub ExamQuestionsAreAnsweredAndTurned()
+        MjpdNo = 5 : FormGame.yxjf = -1   'left by the game played before
         PickNode("娱乐\词句考场")
         Assert.True(Pump(Function() CxFs = "词句考场", 10))
+        Assert.Equal(0, MjpdNo)
+        Assert.Equal(0, FormGame.yxjf)
         Assert.Equal(49, UBound(FormGame.jlMj))
         Assert.Equal(10, MeNet.ComBox.Items.Count)
         Dim w As Integer = MeGame.DisplayRectangle.Width

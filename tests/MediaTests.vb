@@ -78,6 +78,7 @@ Public Class MediaTests
         Assert.Equal(BackMoveWayLb.淡入, BackMoveWay)
         MeImg.mnuComb2.Text = "飞叶"
         Assert.True(PartImgSz.Length >= 2)
+        Assert.True(PartImgSz.Select(Function(p) p.img).Where(Function(i) i IsNot Nothing).Distinct.Count > 2, "leaf pictures")
         Assert.False(PartLockYN)
         MeImg.mnuComb2.Text = "下雪"
         Assert.Equal(PartWay.snow, PartName)

@@ -23,7 +23,8 @@ Public Module RunningApp
                 File.Copy(f, Path.Combine(dir, rel), True)
             End If
         Next
-        Process.Start("ln", "-sfn tempImg " & Path.Combine(dir, "tempimg")).WaitForExit()   'as the build leaves it
+        Process.Start("ln", "-sfn tempImg " & Path.Combine(dir, "tempimg")).WaitForExit()   'as the build leaves them
+        Process.Start("ln", "-sfn myImage " & Path.Combine(dir, "myimage")).WaitForExit()
         Return dir
     End Function
 

@@ -19,6 +19,13 @@ Public Class ShowTests
         Assert.Equal("基本词句", ReadXml(config, "词库范围", "title"))
         Assert.Equal(CjfwLb.基本词句, Cjfw)
         Assert.Equal("jz", ReadXml(config, "词展内容", "title"))
+        For Each w As String In {"高兴", "愉快", "快乐"}   'three backgrounds collected with 收藏当前背景图
+            Word.cm = w
+            MeGame.rnuScbjt.PerformClick()
+        Next
+        f.RadioSctp.PerformClick()   '取自本软件收藏图
+        Assert.Equal("软件收藏", ReadXml(config, "背景图来源", "title"))
+        f.RadioBztp.PerformClick()
         f.RadioQbcj.PerformClick()
         f.RadioDccz.PerformClick()
         f.Close()
