@@ -364,18 +364,17 @@ Partial Public Class FormNet
                 GetYyTgc(cell)
                 mnuFj.Enabled = True
                 LabelGxjg.Enabled = True
-            Case "词缀"
+            Case Else   '词缀：同根词列表；句子：例句，无同根词
                 Word.cm = cell
                 Word.py = ""
                 Word.cy = WordInfor(n, 1)
-                GetYyTgc(cell)
-                Hxdm = CyjlStr
-            Case Else
-                Word.cm = cell
-                Word.py = ""
-                Word.cy = WordInfor(n, 1)
-                GetEngJz(n)
-                Hxdm = Nothing
+                If treePath(1) = "词缀" Then
+                    GetYyTgc(cell)
+                    Hxdm = CyjlStr
+                Else
+                    GetEngJz(n)
+                    Hxdm = Nothing
+                End If
         End Select
         Dim tif As String = DirPath & "image\" & cell & ".tif"
         If File.Exists(tif) AndAlso DmtmsYN = "DMT" Then
