@@ -37,6 +37,7 @@ Partial Public Class FormNet
         End If
         DrawSpaceGrid(30, False)
         mnuText.TextBox.MinimumSize = mnuText.Size
+        AddHandler mnuText.TextBox.Click, AddressOf mnuText_Click
         '树的根节点
         fill_treeleaf(New String() {"音码", "记录号", "词目", "词义", "字数", "句子", "叠字", "结构", "词性", "分类", "趣味", "英语", "收藏本", "娱乐", "词展", "音乐词展"}, 0)
         treePath = New String() {""}
@@ -127,10 +128,12 @@ Partial Public Class FormNet
             AutoSaveCmpz()
             ZjLockYN = True
             FormGame.ylYN = False
+            FormGame.ylCjb.Clear()
             MeGame.Text = "多媒体窗口"
             ComBox.Visible = False
             DrawSpaceGrid(30, False)
         End If
+        If CxFs = "英语" Then LabelGxjg.Enabled = False
         CxFs = fs
         If TreeLeaves.ContainsKey(node.FullPath) Then
             fill_treeleaf(TreeLeaves(node.FullPath), lvl)

@@ -1900,7 +1900,6 @@ nextmp:
             PartImgSz(i).img = bmparr(Rnd() * 4)
         Next
         bmparr = Nothing
-        bmp0.Dispose() : bmp1.Dispose() : bmp2.Dispose() : bmp3.Dispose() : bmp4.Dispose()
     End Sub
 
     ''' <summary>

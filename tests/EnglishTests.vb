@@ -62,6 +62,10 @@ Public Class EnglishTests
         Assert.True(MeNet.LabelGxjg.Enabled)
         ClickOn(MeNet.LabelGxjg)
         Assert.Equal("look  看；瞧" & vbCrLf & "cook  烹调；厨师" & vbCrLf, CyjlStr)
+        PickNode("英语\句子\英语短句")
+        Search("I ")
+        ClickRow(0)
+        Assert.False(MeNet.LabelGxjg.Enabled)   'no 相似词比较 for a sentence
     End Sub
 
     <Fact>

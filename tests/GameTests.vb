@@ -79,6 +79,10 @@ Public Class GameTests
         Dim starts As String = String.Concat(CyjlStr(0), CyjlStr(3), CyjlStr(6), CyjlStr(9), CyjlStr(12))
         PressTile(Enumerable.Range(0, 15).First(Function(pc) Not starts.Contains(FormGame.jlMj(pc, 0))))
         Assert.Equal(20000S, FormGame.clickJs)
+        Assert.True(Pump(Function() FormGame.ylCjb.Contains(-1.0F), 5), "failure scored")
+        PickNode("娱乐\名句配对")   'another game starts with an empty score list
+        Assert.Equal(0, FormGame.ylCjb.Count)
+        Assert.True(Pump(Function() FormGame.ylWz(9, 0) <> 0, 5), "ring drawn")
     End Sub
 
     <Fact>

@@ -80,6 +80,8 @@ Public Class MediaTests
         Assert.True(PartImgSz.Length >= 2)
         Assert.True(PartImgSz.Select(Function(p) p.img).Where(Function(i) i IsNot Nothing).Distinct.Count > 2, "leaf pictures")
         Assert.False(PartLockYN)
+        MeImg.mnuComb2.Text = "飞球"
+        Assert.True(PartImgSz.All(Function(p) p.img.Width > 0), "ball pictures")   'a disposed picture has no width
         MeImg.mnuComb2.Text = "下雪"
         Assert.Equal(PartWay.snow, PartName)
         MeImg.mnuJs.PerformClick()

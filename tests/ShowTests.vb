@@ -75,19 +75,27 @@ Public Class ShowTests
     <Fact>
     Public Sub ContextMenuCollectsTheWordAndSetsTheWallpaper()
         Dim wall As String = Path.Combine(Directory.GetCurrentDirectory, "pic", "desktop.bmp")
+        Dim found As Object = Registry.GetValue("HKEY_CURRENT_USER\Control Panel\Desktop", "Wallpaper", Nothing)
         Using k As RegistryKey = Registry.CurrentUser.CreateSubKey("Control Panel\Desktop")
             k.SetValue("Wallpaper", wall)
         End Using
-        PickNode("叠字\AABB")
-        ClickRow(GridWords().IndexOf("堂堂正正"))
-        Assert.True(MeGame.rnuSccj.Enabled AndAlso MeGame.rnuBjzm.Enabled)
-        MeGame.rnuSccj.PerformClick()
-        Assert.Contains("堂堂正正", File.ReadAllLines(DirPath & "data/scb.txt", Text.Encoding.Default))
-        MeGame.rnuSccj.PerformClick()
-        Assert.Equal("词目雷同！", MeNet.mnuText.Text)
-        MeGame.rnuBjzm.PerformClick()
-        Using b As New Bitmap(wall)
-            Assert.Equal(BackImg.Width, b.Width)   'the current background is the new wallpaper
-        End Using
+        Try
+            PickNode("叠字\AABB")
+            ClickRow(GridWords().IndexOf("堂堂正正"))
+            Assert.True(MeGame.rnuSccj.Enabled AndAlso MeGame.rnuBjzm.Enabled)
+            MeGame.rnuSccj.PerformClick()
+            Assert.Contains("堂堂正正", File.ReadAllLines(DirPath & "data/scb.txt", Text.Encoding.Default))
+            MeGame.rnuSccj.PerformClick()
+            Assert.Equal("词目雷同！", MeNet.mnuText.Text)
+            MeGame.rnuBjzm.PerformClick()
+            Using b As New Bitmap(wall)
+                Assert.Equal(BackImg.Width, b.Width)   'the current background is the new wallpaper
+            End Using
+        Finally   'the user's own desktop setting comes back (none: start.sh writes it)
+            Using k As RegistryKey = Registry.CurrentUser.CreateSubKey("Control Panel\Desktop")
+                If found Is Nothing Then k.DeleteValue("Wallpaper", False) Else k.SetValue("Wallpaper", found)
+                If k.ValueCount = 0 Then Registry.CurrentUser.DeleteSubKey("Control Panel\Desktop")
+            End Using
+        End Try
     End Sub
 End Class

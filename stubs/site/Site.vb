@@ -39,7 +39,7 @@ Module Site
                 Else
                     head = "HTTP/1.1 200 OK"
                 End If
-                head &= vbCrLf & "Content-Type: " & type & vbCrLf & "Content-Length: " & body.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf
+                head &= vbCrLf & "Content-Type: " & type & vbCrLf & "Content-Length: " & body.Length & vbCrLf & "Connection: close" & vbCrLf & "Proxy-Connection: close" & vbCrLf & vbCrLf
                 Dim h() As Byte = Encoding.ASCII.GetBytes(head)
                 stream.Write(h, 0, h.Length)
                 If parts(0) <> "HEAD" Then stream.Write(body, 0, body.Length)
