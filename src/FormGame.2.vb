@@ -18,57 +18,49 @@ Partial Public Class FormGame
                     Next
                 End If
             Case "名句配对"
+                Dim pc As Integer = TileAt(p, 10)
                 If Hit(p, 5, 10) Then
                     NextMj()
                 ElseIf Hit(p, 5, 45) Then
                     StartMjpd()
-                ElseIf ForeLockYN Then
-                    For pc As Integer = 0 To 9
-                        If New Rectangle(ylWz(pc, 0), ylWz(pc, 1), My.Resources.Word.Width, My.Resources.Word.Height).Contains(p) Then
-                            If ylWz(pc, 2) = MjpdNo AndAlso ylWz(pc, 3) >= 100 Then
-                                ylWz(pc, 3) = 0
-                                Word.cy = jlMj(MjpdNo, 0) & "，" & jlMj(MjpdNo, 1)
-                                NextMj()
-                            Else
-                                clickJs += 1
-                            End If
-                            Exit For
-                        End If
-                    Next
+                ElseIf ForeLockYN AndAlso pc >= 0 Then
+                    If ylWz(pc, 2) = MjpdNo AndAlso ylWz(pc, 3) >= 100 Then
+                        ylWz(pc, 3) = 0
+                        Word.cy = jlMj(MjpdNo, 0) & "，" & jlMj(MjpdNo, 1)
+                        NextMj()
+                    Else
+                        clickJs += 1
+                    End If
                 End If
             Case "衔尾相随"
+                Dim pc As Integer = TileAt(p, 15)
                 If Hit(p, 5, 10) Then
                     StartXwxs()
                 ElseIf Hit(p, 5, 45) Then
                     MjpdNo = 1
                     If clickJs <> 888 Then clickJs = 20000
                     TextLockYN = True : Word.cm = CyjlStr : Word.cy = "" : Word.py = "" : TextLockYN = False
-                ElseIf clickJs <> 888 AndAlso clickJs <> 20000 Then
-                    For pc As Integer = 0 To 14
-                        If New Rectangle(ylWz(pc, 0), ylWz(pc, 1), My.Resources.Word.Width, My.Resources.Word.Height).Contains(p) Then
-                            Dim done As Integer = 0
-                            For k As Integer = 0 To 14
-                                If jlMj(k, 2) >= 1 Then done += 1
-                            Next
-                            If jlMj(pc, 2) >= 1 Then Exit For
-                            ' jlMj(k, 2) keeps the order of the clicks. The characters clicked so far and this one must run along
-                            ' the ring (CyjlStr read round) from the first character of one of its five words.
-                            Dim chain As String = ""
-                            For n As Integer = 1 To done
-                                For k As Integer = 0 To 14
-                                    If jlMj(k, 2) = n Then chain &= jlMj(k, 0)
-                                Next
-                            Next
-                            chain &= jlMj(pc, 0)
-                            If Enumerable.Range(0, 5).Any(Function(w) (CyjlStr & CyjlStr).Substring(w * 3, chain.Length) = chain) Then
-                                jlMj(pc, 2) = CStr(done + 1)
-                                If done = 14 Then clickJs = 888
-                            Else
-                                clickJs = 20000
-                            End If
-                            Exit For
-                        End If
+                ElseIf clickJs <> 888 AndAlso clickJs <> 20000 AndAlso pc >= 0 Then
+                    Dim done As Integer = 0
+                    For k As Integer = 0 To 14
+                        If jlMj(k, 2) >= 1 Then done += 1
                     Next
+                    If jlMj(pc, 2) >= 1 Then Exit Select
+                    ' jlMj(k, 2) keeps the order of the clicks. The characters clicked so far and this one must run along
+                    ' the ring (CyjlStr read round) from the first character of one of its five words.
+                    Dim chain As String = ""
+                    For n As Integer = 1 To done
+                        For k As Integer = 0 To 14
+                            If jlMj(k, 2) = n Then chain &= jlMj(k, 0)
+                        Next
+                    Next
+                    chain &= jlMj(pc, 0)
+                    If Enumerable.Range(0, 5).Any(Function(w) (CyjlStr & CyjlStr).Substring(w * 3, chain.Length) = chain) Then
+                        jlMj(pc, 2) = CStr(done + 1)
+                        If done = 14 Then clickJs = 888
+                    Else
+                        clickJs = 20000
+                    End If
                 End If
         End Select
     End Sub
@@ -99,6 +91,16 @@ Partial Public Class FormGame
 
     Private Shared Function Hit(ByVal p As Point, ByVal x As Integer, ByVal y As Integer) As Boolean
         Return New Rectangle(x, y, My.Resources.start.Width, My.Resources.start.Height).Contains(p)
+    End Function
+
+    ''' <summary>
+    ''' 点中的字块（名句配对、衔尾相随按 ylWz 所画的位置）；没点中返回 -1
+    ''' </summary>
+    Private Shared Function TileAt(ByVal p As Point, ByVal count As Integer) As Integer
+        For pc As Integer = 0 To count - 1
+            If New Rectangle(ylWz(pc, 0), ylWz(pc, 1), My.Resources.Word.Width, My.Resources.Word.Height).Contains(p) Then Return pc
+        Next
+        Return -1
     End Function
 
     ''' <summary>
@@ -141,7 +143,8 @@ Partial Public Class FormGame
     ''' 开始一组名句配对
     ''' </summary>
     Friend Shared Sub StartMjpd()
-        ReDim jlMj(9, 2), ylWz(9, 3)
+        ' 十句只用前十行；数组与衔尾相随的一样大，因为画图线程可能还在画上一局的十五块
+        ReDim jlMj(14, 2), ylWz(14, 3)
         GetGroupMj()
         GetCjpdFireArr(460, 260)
         PartName = PartWay.fire

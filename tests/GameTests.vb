@@ -15,6 +15,11 @@ Public Class GameTests
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Every tile of the ring placed by ShowDmt (a pass begun before the game started may have placed only the last ones).</summary>
+    Private Shared Function RingDrawn(ByVal tiles As Integer) As Boolean
+        Return Pump(Function() Enumerable.Range(0, tiles).All(Function(pc) FormGame.ylWz(pc, 0) <> 0), 5)
+    End Function
+
     Private Shared Sub PressTile(ByVal pc As Integer)
         Press(FormGame.ylWz(pc, 0) + 40, FormGame.ylWz(pc, 1) + 40)
     End Sub
@@ -47,7 +52,7 @@ Public Class GameTests
     Public Sub FamousLinesArePairedRoundTheRing()
         PickNode("娱乐\名句配对")
         Dim rounds As Integer = FormGame.ylCjb.Count
-        Assert.True(Pump(Function() FormGame.ylWz(9, 0) <> 0, 5), "ring drawn")
+        Assert.True(RingDrawn(10), "ring drawn")
         Dim wrong As Integer = Enumerable.Range(0, 10).First(Function(pc) FormGame.ylWz(pc, 2) <> MjpdNo)
         PressTile(wrong)
         Assert.Equal(1, FormGame.clickJs)
@@ -66,7 +71,7 @@ Public Class GameTests
     Public Sub ChainRingIsClickedInOrderOrFails()
         PickNode("娱乐\衔尾相随")
         Assert.Equal(15, CyjlStr.Length)
-        Assert.True(Pump(Function() FormGame.ylWz(14, 0) <> 0, 5))
+        Assert.True(RingDrawn(15))
         Dim ring As String = CyjlStr & CyjlStr
         For k As Integer = 0 To 14   'by the characters, from the third word, the last tile of a repeated character first
             Dim c As Char = ring(6 + k)
@@ -75,14 +80,14 @@ Public Class GameTests
         Assert.Equal(888S, FormGame.clickJs)
         Press(10, 15)   '重来
         Assert.Equal(0S, FormGame.clickJs)
-        Assert.True(Pump(Function() FormGame.ylWz(14, 0) <> 0, 5))
+        Assert.True(RingDrawn(15))
         Dim starts As String = String.Concat(CyjlStr(0), CyjlStr(3), CyjlStr(6), CyjlStr(9), CyjlStr(12))
         PressTile(Enumerable.Range(0, 15).First(Function(pc) Not starts.Contains(FormGame.jlMj(pc, 0))))
         Assert.Equal(20000S, FormGame.clickJs)
         Assert.True(Pump(Function() FormGame.ylCjb.Contains(-1.0F), 5), "failure scored")
         PickNode("娱乐\名句配对")   'another game starts with an empty score list
         Assert.Equal(0, FormGame.ylCjb.Count)
-        Assert.True(Pump(Function() FormGame.ylWz(9, 0) <> 0, 5), "ring drawn")
+        Assert.True(RingDrawn(10), "ring drawn")
     End Sub
 
     <Fact>

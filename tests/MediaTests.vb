@@ -8,10 +8,7 @@ Public Class MediaTests
 
     <Fact>
     Public Sub HandConfigurationTakesAPictureFromTheSearchPage()
-        PickNode("音码\A")
-        ClickRow(0)
-        WhileModal(Sub() MeNet.mnuCqbj.PerformClick(), Sub(f) f.Close())   'the notice about the pictures' use
-        Assert.True(Pump(Function() MeImg.Visible AndAlso MeImg.WebBrowser1.ReadyState = WebBrowserReadyState.Complete, 10))
+        OpenMediaWindow()
         Assert.True(MeNet.mnuCqbj.Checked)
         Assert.Equal(MeImg.Height, MeNet.Top)
         Dim link As LinkLabel = MeImg.WebBrowser1.Controls.OfType(Of LinkLabel).First(Function(l) l.Text.Contains("安居乐业"))
@@ -51,10 +48,7 @@ Public Class MediaTests
 
     <Fact>
     Public Sub CategoryPageShowsTheCatalogueThumbnailsAndTakesOne()
-        PickNode("音码\A")
-        ClickRow(0)
-        WhileModal(Sub() MeNet.mnuCqbj.PerformClick(), Sub(f) f.Close())
-        Assert.True(Pump(Function() MeImg.Visible AndAlso MeImg.WebBrowser1.ReadyState = WebBrowserReadyState.Complete, 10))
+        OpenMediaWindow()
         MeImg.mnuJgtk.PerformClick()                                        '景观 → 天空
         Dim thumb As LinkLabel = Nothing
         Assert.True(Pump(Function()
@@ -70,10 +64,7 @@ Public Class MediaTests
 
     <Fact>
     Public Sub EffectsTextAndForegroundTools()
-        PickNode("音码\A")
-        ClickRow(0)
-        WhileModal(Sub() MeNet.mnuCqbj.PerformClick(), Sub(f) f.Close())
-        Assert.True(Pump(Function() MeImg.Visible AndAlso MeImg.WebBrowser1.ReadyState = WebBrowserReadyState.Complete, 10))
+        OpenMediaWindow()
         MeImg.mnuComb.Text = "淡入"
         Assert.Equal(BackMoveWayLb.淡入, BackMoveWay)
         MeImg.mnuComb2.Text = "飞叶"
@@ -103,6 +94,14 @@ Public Class MediaTests
         Assert.Equal(64, BackImg.Width)
         MeImg.mnuBjQj.Text = "背景"
         MeImg.Close()
+    End Sub
+
+    ''' <summary>手工配置媒体 for the first word of 音码 → A: the notice about the pictures' use closed, the search page loaded.</summary>
+    Private Shared Sub OpenMediaWindow()
+        PickNode("音码\A")
+        ClickRow(0)
+        WhileModal(Sub() MeNet.mnuCqbj.PerformClick(), Sub(f) f.Close())
+        Assert.True(Pump(Function() MeImg.Visible AndAlso MeImg.WebBrowser1.ReadyState = WebBrowserReadyState.Complete, 10))
     End Sub
 
     Private Shared Sub OpenAs(ByVal dialog As Form, ByVal file As String)
