@@ -220,13 +220,13 @@ Public Class DownPartImg
                 ReDim PartImgSz(1)
             End If
         End If
-        flower1.Dispose()
+        flower1 = Nothing
         flower2 = Nothing
         flower3 = Nothing
         flower4 = Nothing
         flower5 = Nothing
         flower6 = Nothing
-        flower7.Dispose()
+        flower7 = Nothing
         GC.Collect()
         PartLockYN = False
         PartImgDown = True

@@ -120,6 +120,7 @@ Partial Public Class FormNet
     Private Sub TreeView1_AfterSelect(ByVal sender As Object, ByVal e As TreeViewEventArgs)
         Dim node As TreeNode = e.Node
         mnuScbPj.Checked = False
+        Dim oldBranch As String = String.Join("\", treePath, 0, Math.Min(2, treePath.Length))
         treePath = node.FullPath.Split("\"c)
         Dim lvl As Byte = NodeLevel(node)
         Dim fs As String = treePath(0)
@@ -134,6 +135,8 @@ Partial Public Class FormNet
             DrawSpaceGrid(30, False)
         End If
         If CxFs = "英语" Then LabelGxjg.Enabled = False
+        '英语的另一分支（词缀、词汇、句子）：表格中的行不属于它
+        If fs = "英语" AndAlso CxFs = "英语" AndAlso String.Join("\", treePath, 0, Math.Min(2, treePath.Length)) <> oldBranch Then DrawSpaceGrid(30, False)
         CxFs = fs
         If TreeLeaves.ContainsKey(node.FullPath) Then
             fill_treeleaf(TreeLeaves(node.FullPath), lvl)
@@ -225,15 +228,16 @@ Partial Public Class FormNet
                 CloseFocus()
                 ComBox.Items.Clear()
                 ComBox.Items.AddRange(New String() {"八字句", "10字句", "14字句", "任意句"})
-                ComBox.Text = "八字句"
+                ComBox.Text = "八字句"   '由 ComBox_SelectedIndexChanged 开始一组
                 ComBox.Visible = True
                 MeGame.WebBrowser1.Visible = False
-                FormGame.StartMjpd()
             Case "五词魔方"
                 CloseFocus()
                 If GetArrData(Szcy, DirPath & "data\hzck.mdb", "hzck", IdiomSql) Then
                     MeGame.WebBrowser1.Visible = False
                     FormGame.StartCymf()
+                    ForeImg = Nothing   '不带上一个游戏的前景图
+                    DownSjMusic()
                 End If
             Case "衔尾相随"
                 CloseFocus()
@@ -489,7 +493,7 @@ Partial Public Class FormNet
     ''' 下拉框：名句配对换级别重开一组，词句考场换一套试题
     ''' </summary>
     Private Sub ComBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComBox.SelectedIndexChanged
-        If CxFs = "名句配对" AndAlso FormGame.jlMj IsNot Nothing Then FormGame.StartMjpd()
+        If CxFs = "名句配对" AndAlso ComBox.SelectedIndex >= 0 Then FormGame.StartMjpd()
         If CxFs = "词句考场" Then   '换一套试题
             CxFs = "试题"
             MeImg.WebBrowser1.Navigate(MYNET & "telvivik/cst/st.htm")

@@ -1761,21 +1761,23 @@ nextmp:
     ''' 41 entries, with fixed speeds and positions in entry 0 and one random star colour.
     ''' </summary>
     Friend Sub GetCjpdFireArr(ByVal w0 As Single, ByVal h0 As Single)
-        ReDim PartImgSz(40)
+        '画图线程在画 PartImgSz：新数组填好后再交给它
+        Dim fireSz(40) As PartStruc
         Randomize()
-        PartImgSz(0).vx = 3
-        PartImgSz(0).vy = 10
-        PartImgSz(0).dltL = 460
-        PartImgSz(0).dltR = 260
+        fireSz(0).vx = 3
+        fireSz(0).vy = 10
+        fireSz(0).dltL = 460
+        fireSz(0).dltR = 260
         Dim czj As Integer = Int(Rnd() * 4)
-        For i As Integer = 0 To UBound(PartImgSz)
+        For i As Integer = 0 To UBound(fireSz)
             Select Case czj
-                Case 0 : PartImgSz(0).img = My.Resources.红星
-                Case 1 : PartImgSz(0).img = My.Resources.黄星
-                Case 2 : PartImgSz(0).img = My.Resources.绿星
-                Case 3 : PartImgSz(0).img = My.Resources.青星
+                Case 0 : fireSz(0).img = My.Resources.红星
+                Case 1 : fireSz(0).img = My.Resources.黄星
+                Case 2 : fireSz(0).img = My.Resources.绿星
+                Case 3 : fireSz(0).img = My.Resources.青星
             End Select
         Next
+        PartImgSz = fireSz
     End Sub
 
     '生成下雪的

@@ -1467,6 +1467,7 @@ Line1:
 
         MeNet.LabelJy.Enabled = False
         MeNet.LabelFy.Enabled = False
+        If CxFs = "英语" Then MeNet.LabelGxjg.Enabled = False
 
         MeNet.DataGridView1.Enabled = True
         MeNet.ProgressBar1.Value = 0

@@ -42,6 +42,9 @@ Public Class EnglishTests
         Hxdm = "import"
         ClickRow(1)
         Assert.Null(Hxdm)   'no same-root list under a sentence
+        MeNet.TreeView1.SelectedNode = MeNet.TreeView1.SelectedNode.Parent.PrevNode   '词汇, straight from the sentences
+        Assert.Empty(GridWords())
+        ClickRow(0)
     End Sub
 
     <Fact>
@@ -62,6 +65,8 @@ Public Class EnglishTests
         Assert.True(MeNet.LabelGxjg.Enabled)
         ClickOn(MeNet.LabelGxjg)
         Assert.Equal("look  看；瞧" & vbCrLf & "cook  烹调；厨师" & vbCrLf, CyjlStr)
+        Search("look")
+        Assert.False(MeNet.LabelGxjg.Enabled)   'a new list, no word shown yet
         PickNode("英语\句子\英语短句")
         Search("I ")
         ClickRow(0)

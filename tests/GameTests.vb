@@ -26,9 +26,14 @@ Public Class GameTests
 
     <Fact>
     Public Sub FiveWordCubeIsSolvedBySwappingTiles()
+        PickNode("娱乐\衔尾相随")   'leaves its one-frame picture as the foreground
+        Assert.True(Pump(Function() ForeImg IsNot Nothing AndAlso Not SeekImgRun, 10), "girl")
+        File.Delete(DirPath & "tempimg\cymf.mid")
         PickNode("娱乐\五词魔方")
         Assert.Equal("五词魔方", MeGame.Text)
         Assert.True(PartLockYN, "playing")
+        Assert.Null(ForeImg)
+        Assert.True(Pump(Function() File.Exists(DirPath & "tempimg\cymf.mid"), 5), "its music")
         Dim before As Integer = FormGame.ylCjb.Count
         Dim swaps As Integer = 0
         For k As Integer = 0 To 15
@@ -42,6 +47,8 @@ Public Class GameTests
         Next
         Assert.Equal(swaps, FormGame.cymfBqs)
         Assert.False(PartLockYN)
+        Assert.True(PartImgSz.All(Function(p) p.img.Width > 0), "flower pictures")   'a disposed picture has no width
+        Assert.True(ForeImg.GetFrameCount(Imaging.FrameDimension.Time) > 5, "the band")
         Assert.True(Pump(Function() FormGame.ylCjb.Count > before, 5), "scored")
         Press(10, 95)   '重新开始
         Assert.True(PartLockYN, "restarted")
