@@ -444,7 +444,7 @@ Partial Public Class FormNet
 
         If CxFs = "英语" Then
             yStr = DataGridView1.CurrentCell.Value
-            If yStr.Length < 1 Then
+            If Len(yStr) < 1 Then
                 mnuText.Text = "请选择表格中的单词！"
                 Exit Sub
             End If
@@ -555,7 +555,7 @@ Partial Public Class FormNet
         Dim str As String
         If CxFs = "英语" Then
             yStr = DataGridView1.CurrentCell.Value
-            If yStr.Length < 1 Then
+            If Len(yStr) < 1 Then
                 mnuText.Text = "请选择表格中的单词！"
                 Exit Sub
             End If

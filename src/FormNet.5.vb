@@ -135,6 +135,7 @@ Partial Public Class FormNet
             DrawSpaceGrid(30, False)
         End If
         If CxFs = "英语" Then LabelGxjg.Enabled = False
+        If fs = "英语" Then mnuCqbj.Enabled = False
         '英语的另一分支（词缀、词汇、句子）：表格中的行不属于它
         If fs = "英语" AndAlso CxFs = "英语" AndAlso String.Join("\", treePath, 0, Math.Min(2, treePath.Length)) <> oldBranch Then DrawSpaceGrid(30, False)
         CxFs = fs

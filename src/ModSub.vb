@@ -1048,6 +1048,10 @@ Module ModSub
             MeNet.DataGridView1.Rows(m).Height = 18
         Next
         MeNet.DataGridView1.CurrentCell = Nothing
+        '没有当前行：读它的近义、反义和搜索乐谱等到再显示一个词
+        MeNet.LabelJy.Enabled = False
+        MeNet.LabelFy.Enabled = False
+        MeGame.rnuSsYp.Enabled = False
 
     End Sub
     Friend Sub DrawSpaceGrid11(ByVal wz As String)

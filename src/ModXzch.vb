@@ -1467,7 +1467,10 @@ Line1:
 
         MeNet.LabelJy.Enabled = False
         MeNet.LabelFy.Enabled = False
-        If CxFs = "英语" Then MeNet.LabelGxjg.Enabled = False
+        If CxFs = "英语" Then
+            MeNet.LabelGxjg.Enabled = False
+            MeNet.mnuCqbj.Enabled = False   '英语的手工配置媒体读表格的当前行
+        End If
 
         MeNet.DataGridView1.Enabled = True
         MeNet.ProgressBar1.Value = 0

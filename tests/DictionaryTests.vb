@@ -99,6 +99,8 @@ Public Class DictionaryTests
             ClickOn(label)
             Assert.Equal("没有查到数据！", MeNet.mnuText.Text)
         Next
+        PickNode("记录号")   'another top-level node empties the grid: no word to look up
+        Assert.False(MeNet.LabelJy.Enabled OrElse MeNet.LabelFy.Enabled)
     End Sub
 
     <Fact>

@@ -66,7 +66,7 @@ Public Class EnglishTests
         ClickOn(MeNet.LabelGxjg)
         Assert.Equal("look  看；瞧" & vbCrLf & "cook  烹调；厨师" & vbCrLf, CyjlStr)
         Search("look")
-        Assert.False(MeNet.LabelGxjg.Enabled)   'a new list, no word shown yet
+        Assert.False(MeNet.LabelGxjg.Enabled OrElse MeNet.mnuCqbj.Enabled)   'a new list, no word shown yet
         PickNode("英语\句子\英语短句")
         Search("I ")
         ClickRow(0)
@@ -82,6 +82,11 @@ Public Class EnglishTests
         Assert.Contains("【近义】高兴的" & vbCrLf & " happy" & vbCrLf & "1.  glad", Word.cy)
         ClickOn(MeNet.LabelFy)
         Assert.Contains("【反义】1. happy sad ", Word.cy)
+        ClickRow(5)   'an empty row
+        For Each label As Label In {MeNet.LabelJy, MeNet.LabelFy}
+            ClickOn(label)
+            Assert.Equal("请选择表格中的单词！", MeNet.mnuText.Text)
+        Next
     End Sub
 
     <Fact>

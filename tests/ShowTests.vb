@@ -66,6 +66,7 @@ Public Class ShowTests
         MeGame.rnuGbYp.PerformClick()
         Assert.True(ZjLockYN)
         PickNode("音码")
+        Assert.False(MeGame.rnuSsYp.Enabled)   'no song in the grid any more
         For Each c As FormLrc In Application.OpenForms.OfType(Of FormLrc).ToArray
             c.Close()
         Next
