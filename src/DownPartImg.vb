@@ -27,6 +27,7 @@ Public Class DownPartImg
                 NetLeafImg(i) = New System.Drawing.Bitmap(tmpRes.GetResponseStream())
                 tmpRes.Close()
             Catch ex As Exception
+                If tmpRes IsNot Nothing Then tmpRes.Close()
             End Try
         Next i
         If tmpWQ IsNot Nothing Then tmpWQ.Abort()
@@ -141,9 +142,9 @@ Public Class DownPartImg
             FlowerImgA = Nothing
             Dim netFlowerImgA() As System.Drawing.Bitmap
             ReDim netFlowerImgA(9)
+            Dim tmpRes As System.Net.WebResponse = Nothing
             Try
                 Dim tmpWQ As System.Net.WebRequest = Nothing
-                Dim tmpRes As System.Net.WebResponse = Nothing
                 For i As Integer = 0 To 9
                     ' Collection items are 1-based.
                     ahttpQ = com1.Item(i + 1)
@@ -158,6 +159,7 @@ Public Class DownPartImg
             Catch ex As Exception
                 ' Any failed fetch shrinks the array to two slots, which the Length > 2 check
                 ' treats as failure, leaving PartImgSz untouched.
+                If tmpRes IsNot Nothing Then tmpRes.Close()
                 ReDim netFlowerImgA(1)
             End Try
             com1.Clear()
@@ -182,9 +184,9 @@ Public Class DownPartImg
             Dim webFlowerImgA() As System.Drawing.Bitmap
             ReDim webFlowerImgA(9)
             Dim bs As Short
+            Dim tmpRes As System.Net.WebResponse = Nothing
             Try
                 Dim tmpWQ As System.Net.WebRequest = Nothing
-                Dim tmpRes As System.Net.WebResponse = Nothing
 
                 For i As Integer = 0 To 9
                     hhq = "http://images.example/source/imagezy/QJZHC_花瓣-" & Right("0" & (i + 1).ToString(), 2) & ".gif"
@@ -199,6 +201,7 @@ Public Class DownPartImg
                 tmpWQ.Abort()
                 tmpRes.Close()
             Catch ex As Exception
+                If tmpRes IsNot Nothing Then tmpRes.Close()
                 ReDim webFlowerImgA(1)
             End Try
             ' The upper bound is 9 on success and 1 after a failure.
@@ -211,8 +214,8 @@ Public Class DownPartImg
                     PartImgSz(i).y = -100
                     PartImgSz(i).vx = 2
                     PartImgSz(i).vy = (Rnd() * 8) + 2
-                    ' Int(Rnd() * 9) yields 0 to 8.
-                    PartImgSz(i).img = webFlowerImgA(Int(Rnd() * webFlowerArrUb))
+                    ' Int(Rnd() * 10) yields 0 to 9.
+                    PartImgSz(i).img = webFlowerImgA(Int(Rnd() * (webFlowerArrUb + 1)))
                 Next
                 webFlowerImgA = Nothing
             Else

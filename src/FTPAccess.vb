@@ -7,8 +7,9 @@ Imports System.Text
 ''' </summary>
 Public Class FTPAccess
     Private Const FTP_HOST As String = "www.mysite.example"
-    Private Const FTP_USER As String = "ftpuser"
-    Private Const FTP_PASSWORD As String = "<FTP_PASSWORD>"
+    ' The account is a setting of config.xml, not a literal of the program.
+    Private ReadOnly FTP_USER As String = ReadXml(DirPath & "data\config.xml", "FTP用户名", "title")
+    Private ReadOnly FTP_PASSWORD As String = ReadXml(DirPath & "data\config.xml", "FTP密码", "title")
     Private client As TcpClient
     Private reader As StreamReader
     Private writer As StreamWriter

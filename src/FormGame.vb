@@ -113,7 +113,7 @@ Public Class FormGame
         displayObj = Me
         BackLockYN = False
         ' IsBackground lets the process exit while the drawing loop is still running. The loop's
-        ' only other exit is DmtmsYN no longer equalling "DMT".
+        ' other exits are DmtmsYN no longer equalling "DMT" and the window being closed.
         Dim showthread As New Threading.Thread(AddressOf ShowDmt)
         showthread.IsBackground = True
         showthread.Start()
@@ -367,6 +367,8 @@ Public Class FormGame
             BackLockYN = False
             cymfbitmap.Dispose()
         Catch ex As Exception
+            BackLockYN = False
+            MeNet.mnuText.Text = "保存失败!"
         End Try
     End Sub
 
@@ -487,6 +489,8 @@ Public Class FormGame
             MeNet.mnuText.Text = "操作失败!"
             Exit Sub
         End Try
+        ' No wallpaper file to draw on (an empty value or a missing file).
+        If bakImg Is Nothing Then Beep() : MeNet.mnuText.Text = "设置出错!" : Exit Sub
         Dim sf As New StringFormat
         Dim pzwj As String = DirPath & "data\config.xml"
         Dim sColor As String = ReadXml(pzwj, "文字颜色", "title")
@@ -862,7 +866,9 @@ LaLa:
                                 moveY = y0 - (moveX / x0) * y0
                                 ' A TextureBrush tiles from the origin, so the ellipse shows the
                                 ' new image at its own position.
-                                myBuffer.Graphics.FillEllipse(New TextureBrush(BackImg), New Rectangle(x0 - moveX, moveY, moveX * 2, (y0 - moveY) * 2))
+                                Using tb As New TextureBrush(BackImg)
+                                    myBuffer.Graphics.FillEllipse(tb, New Rectangle(x0 - moveX, moveY, moveX * 2, (y0 - moveY) * 2))
+                                End Using
                             Else
                                 myBuffer.Graphics.DrawImageUnscaled(BackImg, 0, 0)
                                 clickJs = 1
@@ -1777,10 +1783,12 @@ LaLa2:
             End If
             myBuffer.Graphics.DrawString("作者QQ:123456789", New Font("宋体", 12), Brushes.Red, 5, showH - 20)
 
-            ' The only way out of the loop. Once DmtmsYN is not "DMT" the thread ends and nothing
-            ' more is painted.
-            If DmtmsYN = "DMT" Then
-                myBuffer.Render(displayObj.CreateGraphics())
+            ' The way out of the loop. Once DmtmsYN is not "DMT", or the window is closed, the thread
+            ' ends and nothing more is painted.
+            If DmtmsYN = "DMT" AndAlso Not IsDisposed Then
+                Using g As Graphics = displayObj.CreateGraphics()
+                    myBuffer.Render(g)
+                End Using
             Else
                 Exit Sub
             End If

@@ -7,6 +7,7 @@ Public Class FormLrc
     Friend Sub ShowLrc(ByVal MusicText As String, ByVal s As Double)
         ' Once czYN is cleared, nothing more is drawn.
         If czYN = False Then Exit Sub
+        Dim oldBP As Bitmap = BP
         BP = New Bitmap(Width, Height)
         Using g As Graphics = Graphics.FromImage(BP)
             g.SmoothingMode = SmoothingMode.HighQuality
@@ -43,6 +44,7 @@ Public Class FormLrc
             g.DrawImage(GetStringImage(MusicText), New Rectangle(0, 0, CInt(Me.Width * s), Me.Height), New Rectangle(0, 0, CInt(Me.Width * s), Me.Height), GraphicsUnit.Pixel)
         End Using
         BackgroundImage = BP
+        If oldBP IsNot Nothing Then oldBP.Dispose()
         DrawBP(Me, BP, 255)
     End Sub
 
@@ -115,7 +117,7 @@ Public Class FormLrc
         If showText <> Nothing Then
             If CxFs = "词展" Then
                 Dim r As Rectangle
-                Dim s As SizeF = GetWordSize(showText, New Font("幼圆", 40, FontStyle.Regular, GraphicsUnit.Pixel))
+                Dim s As SizeF = GetWordSize(showText, FT)
                 ' Mouse coordinates are moved to screen space to match the centred rectangle that
                 ' the timer positions.
                 r = New Rectangle((ww - Me.Width) / 2, hh - s.Height - 15, s.Width, s.Height)
@@ -140,7 +142,7 @@ Public Class FormLrc
         If CxFs = "音乐词展" Then
             If FormGame.LrcGch <> showText Then
                 showText = FormGame.LrcGch
-                Dim s As SizeF = GetWordSize(showText, New Font("幼圆", 40, FontStyle.Regular, GraphicsUnit.Pixel))
+                Dim s As SizeF = GetWordSize(showText, FT)
                 Width = s.Width + 50
                 Left = (ww - Me.Width) / 2
                 Top = hh - s.Height - 15
@@ -158,7 +160,7 @@ Public Class FormLrc
                 yn = Not yn
                 timerJs = 0
                 GetCzText(showText)
-                Dim s As SizeF = GetWordSize(showText, New Font("幼圆", 40, FontStyle.Regular, GraphicsUnit.Pixel))
+                Dim s As SizeF = GetWordSize(showText, FT)
                 If AutoYycz = "zw" Then
                     If Cznr = "jz" Then
                         ' Each "；" part goes on its own line and keeps its "；", so "a；b" becomes

@@ -281,14 +281,15 @@ Public Class FormMain
                        ByVal saveFile As String) As Boolean
         ProgressBar2.Visible = True
         ProgressBar2.Value = 2
+        Dim writeStream As FileStream = Nothing
         Try
             Dim myrq As HttpWebRequest = WebRequest.Create(URL)
             myrq.Timeout = 10000
             Dim httpRes As HttpWebResponse = myrq.GetResponse()
             Dim totalBytes As Long = httpRes.ContentLength()
-            ProgressBar2.Maximum = totalBytes
+            If totalBytes > 0 Then ProgressBar2.Maximum = totalBytes   'no stated length: no progress
             Dim resStream As Stream = httpRes.GetResponseStream()
-            Dim writeStream As New FileStream(saveFile, _
+            writeStream = New FileStream(saveFile, _
                       FileMode.Create)
             Dim totalDownloadedByte As Long = 0
             Dim by(1024) As Byte
@@ -298,7 +299,7 @@ Public Class FormMain
             While (osize > 0)
                 totalDownloadedByte = osize + totalDownloadedByte
                 writeStream.Write(by, 0, osize)
-                ProgressBar2.Value = CType(totalDownloadedByte, Integer)
+                If totalBytes > 0 Then ProgressBar2.Value = CType(totalDownloadedByte, Integer)
                 osize = resStream.Read(by, 0, _
                         CType(by.Length, Int32))
             End While
@@ -306,6 +307,8 @@ Public Class FormMain
             resStream.Close()
             Return True
         Catch ex As Exception
+            ' A partial file would be taken for a whole one at the next start.
+            If writeStream IsNot Nothing Then writeStream.Close() : File.Delete(saveFile)
             MsgBox("下载文件【" & saveFile & "】失败！", vbInformation, "友情提示")
             Return False
         End Try
@@ -346,6 +349,7 @@ Public Class FormMain
                     '解密已下载的加密文件
                     meFile = Replace(rarFile, ".rar", ".mdb")
                     Result = JmjmFile(meFile, YSMM, "in")
+                    If Not Result Then MsgBox("数据处理失败，请重启或请重新安装！", vbInformation, "提示") : End
                     File.Delete(meFile)
                     rarFile = Replace(meFile, ".mdb", "mi.mdb")
                     meFile = Replace(meFile, ".mdb", ".db")

@@ -240,6 +240,7 @@ Partial Public Class FormNet
                 If File.Exists(SourceMdb) Then
                     File.Delete(SourceMdb)
                 End If
+                Me.Cursor = Cursors.Arrow : MeNet.ProgressBar1.Value = 0
                 Exit Sub
             Else
                 ' The plain copy is renamed to hzck.mdb, replacing any older one, because the
@@ -259,15 +260,17 @@ Partial Public Class FormNet
                             File.Delete(SourceMdb)
                         End If
                         If File.Exists(DestMdb) Then
-                            File.Delete(SourceMdb)
+                            File.Delete(DestMdb)
                         End If
                     Catch ErrInfo2 As Exception
                     End Try
+                    Me.Cursor = Cursors.Arrow : MeNet.ProgressBar1.Value = 0
                     Exit Sub
                 End Try
             End If
         Else
             MeNet.mnuText.Text = "词库文件损坏！"
+            Me.Cursor = Cursors.Arrow : MeNet.ProgressBar1.Value = 0
             Exit Sub
         End If
         MeNet.ProgressBar1.Value = 20
@@ -367,14 +370,16 @@ Partial Public Class FormNet
                         Me.mnuText.Text = "更新失败！"
                     End If
                 Catch ErrInfo As Exception
+                    Me.mnuText.Text = "更新失败！"
                 End Try
             End If
         Else
             mnuText.Text = "更新失败！"
         End If
-        ' The decrypted hzck.mdb is deleted whether or not the update succeeded.
+        ' The decrypted hzck.mdb is deleted whether or not the update succeeded, but kept when
+        ' hzck.db could not be put back, since it is then the only plain copy of the words.
         DestMdb = DirPath & "data\hzck.mdb"
-        If File.Exists(DestMdb) Then
+        If File.Exists(DestMdb) AndAlso File.Exists(DirPath & "data\hzck.db") Then
             File.Delete(DestMdb)
         End If
 

@@ -258,11 +258,13 @@ Partial Public Class FormNet
         Dim olelines() As String
         Dim chkread As Boolean = ReadFileToArray(olekey, olelines)
         Dim newfileWriter As New StreamWriter("d:\new.txt", False, Encoding.Default)
+        ' The key is a setting of config.xml, not a literal of the program.
+        Dim jmKey As String = ReadXml(DirPath & "data\config.xml", "转换密钥", "title")
         For i = 0 To olelines.Length - 1
             Dim linestr As String = olelines(i)
             ' Reading stops at the first empty line, so lines after a blank one are not converted.
             If linestr = "" Or linestr = Nothing Then Exit For
-            Dim con As String = DcJmJmZf(linestr, X, "<ENCRYPTION_KEY>")
+            Dim con As String = DcJmJmZf(linestr, X, jmKey)
             newfileWriter.WriteLine(con)
             ' The form caption shows the index of the line just written, as progress.
             Text = i.ToString
@@ -305,13 +307,13 @@ Partial Public Class FormNet
         If File.Exists(SaveName) = True Then File.Delete(SaveName)
         Dim MeIo As New StreamWriter(SaveName, False, Encoding.Default)
         Dim sFtpPath As String = "ftp://www.mysite.example/wwwroot/AutoMv/music"
-        Dim sFtpUserID As String = "ftpuser"
-        Dim sFtpPassword As String = "<FTP_PASSWORD>"
+        Dim sFtpUserID As String = ReadXml(DirPath & "data\config.xml", "FTP用户名", "title")
+        Dim sFtpPassword As String = ReadXml(DirPath & "data\config.xml", "FTP密码", "title")
         Dim nLen As Integer = 1800
         Dim sFiles() As String = GetFTPFile(sFtpPath, sFtpUserID, sFtpPassword, nLen)
-        ' UBound gives nLen, not the number of names, so every slot is written. Slots after the
-        ' end of the listing are Nothing and come out as blank lines.
+        ' The listing ends at the first slot that is Nothing.
         For i = 0 To UBound(sFiles, 1)
+            If sFiles(i) Is Nothing Then Exit For
             MeIo.WriteLine(sFiles(i))
         Next
         MeIo.Close()
@@ -320,9 +322,8 @@ Partial Public Class FormNet
     Public Function GetFTPFile(ByVal sFtpPath As String, ByVal sFtpUserID As String, ByVal sFtpPassword As String, ByVal nLen As Integer) As String()
         Dim nCount As Integer = 0
         ' An array declared with upper bound nLen has nLen + 1 slots. The read loop needs one free
-        ' slot for the Nothing that ends the listing, so at most nLen names fit. With nLen = 1800,
-        ' names fill indexes 0 to 1799 and Nothing lands in 1800. A 1801st name would push the
-        ' index past the bound and throw.
+        ' slot for the Nothing that ends the listing; when the last slot is reached the array grows
+        ' by nLen more, so a longer listing is read whole.
         Dim sList(nLen) As String
         Dim IoconFtp As System.Net.FtpWebRequest = CType(System.Net.WebRequest.Create(sFtpPath), System.Net.FtpWebRequest)
         IoconFtp.Method = System.Net.WebRequestMethods.Ftp.ListDirectory
@@ -335,6 +336,7 @@ Partial Public Class FormNet
         Dim Ftpreader As New System.IO.StreamReader(Ftpstream, System.Text.Encoding.Default)
         sList(nCount) = Ftpreader.ReadLine
         While Not IsNothing(sList(nCount))
+            If nCount = UBound(sList) Then ReDim Preserve sList(nCount + nLen)
             nCount += 1
             sList(nCount) = Ftpreader.ReadLine
         End While
@@ -344,9 +346,9 @@ Partial Public Class FormNet
         Return sList
     End Function
     Private Sub UpXmlFile(ByVal bdFile As String, ByVal webFile As String)
-        Dim Ioconftp As FtpWebRequest = FtpWebRequest.Create("http://www.mysite.example/telvivik/up/ftp://203.0.113.46/" & webFile)
+        Dim Ioconftp As FtpWebRequest = FtpWebRequest.Create("ftp://www.mysite.example/wwwroot/telvivik/up/" & webFile)
         Ioconftp.Method = WebRequestMethods.Ftp.UploadFile
-        Ioconftp.Credentials = New NetworkCredential("ftpuser", "<FTP_PASSWORD>")
+        Ioconftp.Credentials = New NetworkCredential(ReadXml(DirPath & "data\config.xml", "FTP用户名", "title"), ReadXml(DirPath & "data\config.xml", "FTP密码", "title"))
         Dim readmes As New StreamReader(bdFile)
         ' The file is read as text and sent as UTF-8 bytes, so ContentLength must be the byte
         ' count, not the character count.

@@ -62,8 +62,8 @@ Partial Public Class FormNet
                             stn = Mid(stn, 2, j - 2)
                             .Cells(ln, 2).value = stn
                         Else
-                            ' With no comma, only the last character is dropped.
-                            stn = Mid(stn, 1, stn.Length - 1)
+                            ' With no comma, only the last character is dropped; an empty rest stays empty.
+                            stn = Mid(stn, 1, Math.Max(stn.Length - 1, 0))
                             .Cells(ln, 2).value = stn
                         End If
 

@@ -137,7 +137,6 @@ Public Class FormSet
         BackMoveWay = BackMoveWayLb.原地不动
         MeNet.MyPlay.URL = Nothing
         MeNet.Panel_up.Height = 70   '控制面板增高
-        MeGame.rnuScbjt.Enabled = True
         BackImg = My.Resources.telvivikFm0      '背景设置原色
         BackImg0 = BackImg
         ForeLockYN = True
@@ -158,9 +157,11 @@ Public Class FormSet
         End If
         DrawSpaceGrid(30, False)
         MeNet.TreeView1.SelectedNode = Nothing
-        MeGame.Text = "多媒体窗口"
-        ' MeGame is replaced here. The later Left and Navigate calls act on the new window.
+        ' MeGame is replaced here. The title, the menu item and the later Left and Navigate calls
+        ' act on the new window.
         MeGame = New FormGame
+        MeGame.Text = "多媒体窗口"
+        MeGame.rnuScbjt.Enabled = True
         MeGame.Show()
         MeNet.Left = 0
         ' Puts the game window directly to the right of MeNet.
@@ -326,7 +327,8 @@ Public Class FormSet
                            228 * 65536 + 200 * 256 + 99, _
                             179 * 65536 + 0 * 256 + 0}
             .ShowHelp = True
-            .ShowDialog()
+            ' A cancelled dialog keeps the colour saved before.
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
         End With
         Dim strfs As String
         ' A colour with R=12, G=34, B=56 is stored as "12,34,56".

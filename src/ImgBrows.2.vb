@@ -139,8 +139,8 @@ Partial Public Class ImgBrows
 
             Randomize()
             Do
-                ' This loop exits only after drawing an index not yet in bb, so the page must hold
-                ' at least 50 lines. With fewer, every index gets used up and the loop never ends.
+                ' This loop exits only after drawing an index not yet in bb. The outer loop asks for
+                ' jj + 1 questions, at most 50 and never more than the page has lines.
                 Do
                     a = Int(Rnd() * jp.Length)
                     If Not bb.Contains(a.ToString) Then    '检测 bb 中是否存在 a 的条目。
@@ -178,7 +178,7 @@ Partial Public Class ImgBrows
                 FormGame.jlMj(i2, 4) = WordToLine(jcM, 2, 1000)
 
                 i2 = i2 + 1
-            Loop While i2 <= 49
+            Loop While i2 <= jj
             MeNet.ComBox.Items.Clear()
             stList = {"试题1", "试题2", "试题3", "试题4", "试题5", _
                     "试题6", "试题7", "试题8", "试题9", "试题10"}
@@ -287,6 +287,7 @@ Partial Public Class ImgBrows
             Else
                 If LCase(Microsoft.VisualBasic.Right(p, 4)) <> ".wma" Then
                     imgUrl_1 = ModImg.getImgUrl(p)
+                    If imgUrl_1 Is Nothing Then Exit Sub
                     imgUrl = imgUrl_1.Replace("\", "")
                     Dim a1 As String
                     a1 = Word.cm
@@ -376,11 +377,11 @@ Partial Public Class ImgBrows
 
             hRequest = System.Net.WebRequest.Create(imgUrl)
             hResponse = hRequest.GetResponse()
-            ' A response with no stated length gives -1, which ProgressBar.Maximum rejects. The
-            ' catch then skips writing the file.
+            ' A response with no stated length gives -1, which ProgressBar.Maximum rejects, so the
+            ' bar then shows no progress.
             iFileLen = hResponse.ContentLength
 
-            MeNet.ProgressBar1.Maximum = iFileLen  '设置进度条的长度
+            If iFileLen > 0 Then MeNet.ProgressBar1.Maximum = iFileLen  '设置进度条的长度
             hStream = hResponse.GetResponseStream()
             wStream = New FileStream(tp, FileMode.Create)
 
@@ -392,7 +393,7 @@ Partial Public Class ImgBrows
                 ' i leaves out the first read, so it stays below Maximum when the length is
                 ' stated.
                 i = iReadLen + i
-                MeNet.ProgressBar1.Value = i   '进度条显示
+                If iFileLen > 0 Then MeNet.ProgressBar1.Value = i   '进度条显示
             End While
 
             wStream.Close()

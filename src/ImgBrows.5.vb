@@ -647,36 +647,42 @@ Partial Public Class ImgBrows
         If mnuJs.Checked Then
             If CxFs = "英语" Then
                 ' Splitting on 【 leaves strarr(0) as the text before the first marker and fields 1
-                ' to 7 after it. The text must keep all seven markers. Fewer markers leaves strarr
-                ' too short, and a 【 typed inside a field shifts every later field.
+                ' to 7 after it. The text must keep all seven markers: with fewer the editor stays
+                ' open, and a 【 typed inside a field shifts every later field.
                 Dim strarr() As String = strTmp.Split(CChar("【"))
+                If strarr.Length < 8 Then
+                    TextLockYN = False
+                    Beep()
+                    MsgBox("文本框中的标签不全！", MsgBoxStyle.Information, "提示")
+                    Exit Sub
+                End If
                 Dim strTmpMe As String
                 strTmpMe = strarr(1)
                 ' InStr finds the 】 of the label, and +2 skips "】:". For example, "词目】:cat" has 】
                 ' at position 3, so Mid starts at 5 and gives "cat".
                 strTmpMe = Mid(strTmpMe, InStr(strTmpMe, "】:") + 2)
-                Word.cm = Word.cm.Replace(vbLf, "")
+                Word.cm = strTmpMe.TrimEnd(ControlChars.Cr, ControlChars.Lf)
                 strTmpMe = strarr(2)
                 strTmpMe = Mid(strTmpMe, InStr(strTmpMe, "】:") + 2)
-                strTmpMe = strTmpMe.Replace(vbLf, "")
+                strTmpMe = strTmpMe.TrimEnd(ControlChars.Cr, ControlChars.Lf)
                 ' 音标 is stored first and the split-meaning text is appended after "|" below. This
                 ' rebuilds the "a|b" form that mnuJs_Click splits.
                 Word.py = strTmpMe
                 strTmpMe = strarr(3)
                 strTmpMe = Mid(strTmpMe, InStr(strTmpMe, "】:") + 2)
-                strTmpMe = strTmpMe.Replace(vbLf, "")
+                strTmpMe = strTmpMe.TrimEnd(ControlChars.Cr, ControlChars.Lf)
                 FormTitle = strTmpMe
                 strTmpMe = strarr(4)
                 strTmpMe = Mid(strTmpMe, InStr(strTmpMe, "】:") + 2)
-                strTmpMe = strTmpMe.Replace(vbLf, "")
+                strTmpMe = strTmpMe.TrimEnd(ControlChars.Cr, ControlChars.Lf)
                 Word.py = Word.py & "|" & strTmpMe
                 strTmpMe = strarr(5)
                 strTmpMe = Mid(strTmpMe, InStr(strTmpMe, "】:") + 2)
-                strTmpMe = strTmpMe.Replace(vbLf, "")
+                strTmpMe = strTmpMe.TrimEnd(ControlChars.Cr, ControlChars.Lf)
                 Word.cy = strTmpMe
                 strTmpMe = strarr(6)
                 strTmpMe = Mid(strTmpMe, InStr(strTmpMe, "】:") + 2)
-                strTmpMe = strTmpMe.Replace(vbLf, "")
+                strTmpMe = strTmpMe.TrimEnd(ControlChars.Cr, ControlChars.Lf)
                 ' A 例句 field of 5 characters or fewer leaves Word.zj unchanged.
                 If strTmpMe.Length > 5 Then
                     Word.zj = strTmpMe
@@ -685,7 +691,7 @@ Partial Public Class ImgBrows
                 ' needs at least two characters after the label, and CyjlStr is stored with the
                 ' label included.
                 strTmpMe = strarr(7)
-                strTmpMe = strTmpMe.Replace(vbLf, "")
+                strTmpMe = strTmpMe.TrimEnd(ControlChars.Cr, ControlChars.Lf)
                 If strTmpMe.Length > 8 Then
                     CyjlStr = strTmpMe
                 End If
@@ -707,6 +713,7 @@ Partial Public Class ImgBrows
         ButtonQx.Visible = False
         ' This message shows even when neither item was checked and nothing changed.
         MeNet.mnuText.Text = "信息已更改！"
+        MyFont.Dispose()
         TextLockYN = False
         MenuStrip1.Enabled = True
     End Sub

@@ -45,7 +45,7 @@ Module ModImg
             End If
 
             ' The extension chooses the format the image is re-encoded in. Anything not listed,
-            ' including "tif", uses MemoryBmp.
+            ' including "tif", uses PNG, since MemoryBmp has no encoder to save with.
             Select Case backImgBdPathExt   '为背景图片选择图片格式
                 Case "jpg"
                     Myformat = Imaging.ImageFormat.Jpeg
@@ -62,7 +62,7 @@ Module ModImg
                 Case "bmp"
                     Myformat = Imaging.ImageFormat.Bmp
                 Case Else
-                    Myformat = Imaging.ImageFormat.MemoryBmp
+                    Myformat = Imaging.ImageFormat.Png
             End Select
 
             Dim mstream As New MemoryStream            '将背景图片保从到Stream中
@@ -123,14 +123,14 @@ Module ModImg
             Else
                 cminfor = Word.py & "|" & Word.cm & "|" & Word.cy
             End If
-            ' The record goes straight into the XML text parsed below, and angle brackets would
-            ' break that text, so they become parentheses.
+            ' The record goes into the XML text parsed below. Angle brackets become parentheses,
+            ' and both records are escaped there, so an "&" in a URL or a field keeps the text valid.
             cminfor = Replace(cminfor, "<", "(")  '处理掉转义符
             cminfor = Replace(cminfor, ">", ")")
 
             ' Base64 uses only letters, digits, "+", "/" and "=", so the image data needs no
             ' escaping.
-            pic.LoadXml("<pic><imginfor>" & imginfor & "</imginfor><cminfor>" & cminfor & "</cminfor><foreimg>" & foreImgFileHex _
+            pic.LoadXml("<pic><imginfor>" & System.Security.SecurityElement.Escape(imginfor) & "</imginfor><cminfor>" & System.Security.SecurityElement.Escape(cminfor) & "</cminfor><foreimg>" & foreImgFileHex _
                             & "</foreimg><photo>" & memx & "</photo></pic>")
             '如果是词语展开  就按词语作为文件名保存，如果是成语展开，就按成语作为文件名保存  否则取ID号为文件名保存
             cmPath = Nothing
@@ -154,12 +154,14 @@ Module ModImg
             '对将图片的全部参数进行保存的xml文件进行压缩成tif文件
             tifPath = Replace(cmPath, ".xml", ".tif")
             Dim zipYN As Boolean = ClsZip.ZipFile(cmPath, tifPath)
+            If zipYN = False Then MeNet.mnuText.Text = "保存失败!" : backimg.Dispose() : Exit Sub
             File.Delete(cmPath)       '删除XML文件
 
             MeNet.mnuText.Text = "保存成功!"
             ' Image.FromFile keeps the file open until this Dispose.
             backimg.Dispose()
         Catch ex As Exception
+            TextLockYN = False
             MeNet.mnuText.Text = "保存失败!"
         End Try
     End Sub
@@ -195,7 +197,7 @@ Module ModImg
                 Case "bmp"
                     Myformat = Imaging.ImageFormat.Bmp
                 Case Else
-                    Myformat = Imaging.ImageFormat.MemoryBmp
+                    Myformat = Imaging.ImageFormat.Png
             End Select
 
             mstream = New MemoryStream
@@ -223,7 +225,9 @@ Module ModImg
             Dim backimgNode As XmlNode = pic.SelectSingleNode("/pic/photo")  '取photo作为背景图片
             Dim memx As String = backimgNode.InnerText    '取出node的内容
             mstream = New MemoryStream(Convert.FromBase64String(memx))     '读取新的Stream
-            Dim backimg As Image = New Bitmap(mstream)    '取出背景图片
+            ' A copy is taken while the stream is open, since the stream is closed before the
+            ' picture is drawn.
+            Dim backimg As Image = New Bitmap(New Bitmap(mstream))    '取出背景图片
             '要得到背景图片扩展名
             Dim backImgBdPathExt As String = Mid(BackImgBdPath, InStrRev(BackImgBdPath, ".") + 1).ToLower
             Select Case backImgBdPathExt
@@ -956,12 +960,13 @@ mtp10:
         End If
 
         If File.Exists(fileName) = False Then
+            Dim fs As Stream = Nothing
             Try
                 Dim fReq As HttpWebRequest = HttpWebRequest.Create(webUrl)
                 Dim frep As HttpWebResponse = fReq.GetResponse()
                 Dim fLen As Long = frep.ContentLength
                 Dim rStream As Stream = frep.GetResponseStream()
-                Dim fs As Stream = New FileStream(fileName, FileMode.Create)
+                fs = New FileStream(fileName, FileMode.Create)
                 Dim nSize As Integer
                 ' btAry(1024) has 1025 elements.
                 Dim btAry(1024) As Byte
@@ -974,6 +979,8 @@ mtp10:
                 fs.Close()
                 rStream.Close()
             Catch ex As Exception
+                ' A partial file would later be taken for a whole one.
+                If fs IsNot Nothing Then fs.Close() : File.Delete(fileName)
             End Try
 
         End If
@@ -988,8 +995,8 @@ mtp10:
                         BackImg = image0.Clone
                         BackLockYN = False
 
-                        Dim frameDimension As FrameDimension = New FrameDimension(BackImg0.FrameDimensionsList(0))
-                        BackDhzs = BackImg0.GetFrameCount(frameDimension)
+                        Dim frameDimension As FrameDimension = New FrameDimension(image0.FrameDimensionsList(0))
+                        BackDhzs = image0.GetFrameCount(frameDimension)
                         BackLockYN = True
                         If BackDhzs > 1 Then
                             Dim fxx As FileInfo = New FileInfo(BackImgBdPath)
@@ -1236,10 +1243,11 @@ nextmp:
     '从页面中取出一个图片地址
     Friend Function getImgUrl(ByVal url As String) As String
         ' Returns the first image URL on the page that passes the same filter as the search, or
-        ' Nothing. ReadWebCode must return text, since Split is called on it directly.
+        ' Nothing, also when the page cannot be read.
         Dim strimgUrl As String
         Dim jsu As Integer
         Dim html As String = ReadWebCode(url)
+        If html Is Nothing Then Return Nothing
         Dim webXx As Integer
         Dim resArry() As String = html.Split(""""c)
         Dim urlLb As ArrayList = New ArrayList
@@ -1547,8 +1555,8 @@ nextmp:
             czj = Rnd() * 12
             czjs = webUrl(czj)
             Dim fiPath As String = DirPath & "tempImg\xwxs.gif"
-            ' When xwxs.gif exists it is deleted and nothing is downloaded on this call, so fbit
-            ' stays the 1×1 blank bitmap. The old file is shown only if the delete fails.
+            ' An xwxs.gif left by an earlier call is deleted and a new one downloaded. The old
+            ' file is shown only if the delete fails.
             If File.Exists(fiPath) = True Then
                 Try
                     File.Delete(fiPath)
@@ -1561,7 +1569,8 @@ nextmp:
 
                 End Try
 
-            Else
+            End If
+            If File.Exists(fiPath) = False Then
                 Try
                     Dim fReq As New WebClient
                     fReq.DownloadFile(czjs, fiPath)

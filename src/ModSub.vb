@@ -396,7 +396,7 @@ Module ModSub
         DataOK = DataSeek(DirPath & "data\" & "zhck.mdb", "zhck", sql)
         Dim dataCount As Integer
         MeNet.ProgressBar1.Value = 20
-        Dim dataArr() As String = Nothing
+        Dim dataArr() As String = {}   'no rows leave it empty, and no similar word is found
         Dim cyArr() As String = Nothing
 
         If DataOK = True Then
@@ -437,7 +437,7 @@ Module ModSub
             For i = 0 To UBound(dataArr)
                 testWord = dataArr(i)
                 If testWord.Length > lenWord Then
-                    If Mid(testWord, 1, lenWord - 1) = Word Then
+                    If Mid(testWord, 1, lenWord) = Word Then
                         col.Add(testWord & "  " & cyArr(i))
                     ElseIf Mid(testWord, 2) = Word Then
                         col.Add(testWord & "  " & cyArr(i))
@@ -922,6 +922,7 @@ Module ModSub
             End If
             success = ftp.ChangeDirectory("/wwwroot/qcmd")
             If success = False Then
+                ftp.QUIT()
                 MsgBox("查找目录失败，不能下载，请另选时段进行！") : Return False
             End If
             If IO.File.Exists(bdFile) Then
@@ -1015,7 +1016,7 @@ Module ModSub
             offset = offset - ms
 
         End While
-        Dim fs As System.IO.FileStream = New System.IO.FileStream(saveFile, IO.FileMode.OpenOrCreate, IO.FileAccess.Write)
+        Dim fs As System.IO.FileStream = New System.IO.FileStream(saveFile, IO.FileMode.Create, IO.FileAccess.Write)
         fs.Write(byt, 0, pos) '创建本地文件
         str.Close()
         fs.Close()

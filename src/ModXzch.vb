@@ -222,6 +222,8 @@ Module ModXzch
                                 flagGd = True
                                 collCy.Add(strCy(y), strCy(y))
 
+                            Else
+                                arrSz.Add(zjh & "0" & strCy(y))
                             End If
                         Else
                             arrSz.Add(zjh & "0" & strCy(y))
@@ -252,8 +254,7 @@ Module ModXzch
             End If
         Next
 
-        ' The output is sized from numSl. numSl counts every loop step, including steps where
-        ' nothing was added.
+        ' The output is sized from numSl, which counts every loop step; each step adds one entry.
         ReDim arrJlzl(numSl - 1)
         arrSz.CopyTo(arrJlzl)
         arrSz.Clear()
@@ -319,11 +320,13 @@ Module ModXzch
         Dim strK2 As String = ""
 
         ' GetJlcl can return True with a chain shorter than asked for, so the chain is requested
-        ' again with new random picks until it reaches numSd words. Only a False return leaves the
-        ' loop without a chain.
+        ' again with new random picks until it reaches numSd words. A False return, or 100 tries
+        ' that all stop short (no chain that deep starts here), leaves the loop without a chain.
+        Dim numCs As Integer = 0
         Do
             Ret = GetJlcl(numSd, strK, arrFind)
-            If Ret = False Then
+            numCs += 1
+            If Ret = False OrElse (numCs >= 100 AndAlso arrFind.Count < numSd) Then
                 flagSb = True
                 Exit Do
             End If
@@ -456,6 +459,8 @@ Module ModXzch
                 ' not put in front of the chain text.
                 If strX.Length = 1 Then strX = Nothing
                 Dim numKs As Integer = Array.IndexOf(SzcySz, strSz)
+                ' A chain whose last character starts no word goes no further.
+                If numKs = -1 Then Continue For
                 ' Because Szcy is sorted, words with the same first character are contiguous. The
                 ' scan covers at most 301 entries from the first match and stops at the first
                 ' different first character.
@@ -1574,10 +1579,11 @@ Line1:
         Dim intHang As Integer
         Dim intLie As Integer
         '
-        Dim arr1() As String = New String() {"n.", "v.", "vt.", "vi.", "a.", "adj.", "ad.", "/", "adv.", "interj.", "int.", "pron.", "&", "的"}
+        Dim arr1() As String = New String() {"adv.", "pron.", "n.", "v.", "vt.", "vi.", "a.", "adj.", "ad.", "/", "interj.", "int.", "&", "的"}
         Dim arrsp() As String
 
-        ' Strips part-of-speech markers and joiners before splitting. For example, "n.书，本子；(口)册"
+        ' Strips part-of-speech markers and joiners before splitting, the markers that hold a
+        ' shorter one ("adv." holds "v.", "pron." holds "n.") first. For example, "n.书，本子；(口)册"
         ' becomes "书", "本子" and "册".
         For intHang = 0 To UBound(arr1)
             cy = Replace(cy, arr1(intHang), "")

@@ -213,7 +213,7 @@ Module Sub_Main
             End If
             netLib = DirPath & "telvivikGx.exe"
             netLnk = "http://www.wordsite.example/telvivik/telvivikGx.exe"
-            If File.Exists(netLnk) Then
+            If File.Exists(netLib) Then
                 Dim fi As New FileInfo(netLib)
                 If fi.Length < 51508 Then
                     Try

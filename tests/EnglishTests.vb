@@ -58,6 +58,18 @@ Public Class EnglishTests
         Assert.Equal("He is a careless boy." & vbCrLf & "他是个粗心的男孩。", Word.zj)
         Assert.Equal("care+less", FormTitle)
         Assert.True(MeNet.mnuFj.Enabled)
+        WhileModal(Sub() MeNet.mnuCqbj.PerformClick(), Sub(f) f.Close())   '手工配置媒体 → 解释: the fields edited
+        MeImg.mnuJs.PerformClick()
+        MeImg.TextBox1.Text = MeImg.TextBox1.Text.Replace("【词目】:care+less", "【词目】:care+lessly")
+        WhileModal(Sub() MeImg.ButtonWc.PerformClick(), Sub(f) f.Close())
+        Assert.Equal("care+lessly", Word.cm)
+        Assert.Equal("粗心的；不小心的", Word.cy)   'no line break left at a field's end
+        MeImg.mnuJs.PerformClick()
+        MeImg.TextBox1.Text = MeImg.TextBox1.Text.Replace("【例句】", "")
+        WhileModal(Sub() MeImg.ButtonWc.PerformClick(), Sub(f) f.Close())   'a label missing: refused
+        Assert.False(TextLockYN)
+        MeImg.ButtonQx.PerformClick()
+        MeImg.Close()
         ClickRow(0)
         Assert.Equal("careful :  小心的；仔细的" & vbCrLf & "careless :  粗心的；不小心的" & vbCrLf, CyjlStr)
         Search("book")

@@ -76,6 +76,7 @@ Public Class GameTests
 
     <Fact>
     Public Sub ChainRingIsClickedInOrderOrFails()
+        ForeImg = Nothing
         PickNode("娱乐\衔尾相随")
         Assert.Equal(15, CyjlStr.Length)
         Assert.True(RingDrawn(15))
@@ -85,8 +86,11 @@ Public Class GameTests
             PressTile(Enumerable.Range(0, 15).Last(Function(pc) FormGame.jlMj(pc, 0) = c AndAlso FormGame.jlMj(pc, 2) = "0"))
         Next
         Assert.Equal(888S, FormGame.clickJs)
-        Press(10, 15)   '重来
+        Assert.True(Pump(Function() ForeImg IsNot Nothing, 10) AndAlso ForeImg.Width > 1, "girl")
+        ForeImg = Nothing
+        Press(10, 15)   '重来, with the girl's picture of the first round still in tempImg
         Assert.Equal(0S, FormGame.clickJs)
+        Assert.True(Pump(Function() ForeImg IsNot Nothing, 10) AndAlso ForeImg.Width > 1, "a new girl")
         Assert.True(RingDrawn(15))
         Dim starts As String = String.Concat(CyjlStr(0), CyjlStr(3), CyjlStr(6), CyjlStr(9), CyjlStr(12))
         PressTile(Enumerable.Range(0, 15).First(Function(pc) Not starts.Contains(FormGame.jlMj(pc, 0))))
@@ -137,6 +141,12 @@ Public Class GameTests
         Assert.Equal(If(FormGame.jlMj(MjpdNo, (right + 1) Mod 4 + 1) = FormGame.jlMj(MjpdNo, 5), 1, -1), FormGame.zjcsSelect)
         MeNet.ComBox.Text = "试题2"
         Assert.True(Pump(Function() CxFs = "词句考场" AndAlso FormGame.zjcsSelect = 0, 10))
+        Dim page As String = Path.Combine(Directory.GetCurrentDirectory, "data", "st3.htm")   'a page of three questions
+        File.WriteAllText(page, "<html><body>意思是指国家疆土辽阔的成语是：地大物博-云开日出-自由自在-闷闷不乐<br>意思是长久分别之后再次相见的成语是：久别重逢-天涯海角-画龙点睛-合情合理<br>意思是形容花费的力气小的成语是：事半功倍-半途而废-私心杂念-怪模怪样</body></html>")
+        CxFs = "试题"
+        MeImg.WebBrowser1.Navigate(page)
+        Assert.True(Pump(Function() CxFs = "词句考场", 10))
+        Assert.Equal(2, UBound(FormGame.jlMj))
     End Sub
 
     <Fact>

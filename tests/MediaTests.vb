@@ -17,6 +17,9 @@ Public Class MediaTests
         Assert.True(Pump(Function() BackImg IsNot before, 10))
         Assert.Equal(MeGame.DisplayRectangle.Width, BackImg.Width)
         Assert.True(File.Exists(BackImgBdPath))
+        MeImg.mnuYhxx.PerformClick()
+        MeImg.TextBox1.Text = "张三&李四"   'an & in a field of the scene
+        WhileModal(Sub() MeImg.ButtonWc.PerformClick(), Sub(f) f.Close())
         WhileModal(Sub() MeImg.mnuPzgx.PerformClick(), Sub(f) f.Close())   '保存
         Dim tif As String = DirPath & "image/" & Word.ID & ".tif"
         Assert.True(File.Exists(tif))
@@ -42,6 +45,7 @@ Public Class MediaTests
         Assert.True(MeNet.mnuDele.Enabled)
         Assert.Equal("安居乐业", Word.cm)
         Assert.Equal(1024, BackImg.Width)   'the picture taken above, read back from the scene
+        Assert.Equal("张三&李四", Word.userName)
         WhileModal(Sub() MeNet.mnuDele.PerformClick(), Sub(f) f.Controls.OfType(Of Button).First.PerformClick())   '删除当前配置: 是
         Assert.False(File.Exists(tif))
     End Sub

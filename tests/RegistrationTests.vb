@@ -83,10 +83,12 @@ Public Class RegistrationTests
         Dim rows As New List(Of String)(Enumerable.Repeat("w" & ControlChars.Tab & "x", 19793))
         rows.Add("happy" & ControlChars.Tab & "英[ˈhæpi] [美] [ˈhæpi],形容词")
         rows.Add("sad" & ControlChars.Tab & "no phonetics")
+        rows.Add("odd" & ControlChars.Tab & "英 [美]")   'nothing after the tag
         File.WriteAllLines(book, rows)
         RunMenu(MeNet.mnuUpFile)
         Dim after() As String = File.ReadAllLines(book)
         Assert.Equal("happy" & ControlChars.Tab & "ˈhæpi]", after(19793))
         Assert.Equal("sad" & ControlChars.Tab & "no phonetics", after(19794))
+        Assert.Equal("odd", after(19795).TrimEnd(ControlChars.Tab))
     End Sub
 End Class

@@ -23,11 +23,22 @@ Public Class ShowTests
             Word.cm = w
             MeGame.rnuScbjt.PerformClick()
         Next
+        Word.cm = "高兴/愉快"   'no such file name: the background goes on moving
+        MeGame.rnuScbjt.PerformClick()
+        Assert.Equal("保存失败!", MeNet.mnuText.Text)
+        Assert.False(BackLockYN)
+        Dim colour As String = ReadXml(config, "文字颜色", "title")
+        WhileModal(Sub() f.ButWzys.PerformClick(), Sub(d) d.Close())   'the colour dialog cancelled
+        Assert.Equal(colour, ReadXml(config, "文字颜色", "title"))
         f.RadioSctp.PerformClick()   '取自本软件收藏图
         Assert.Equal("软件收藏", ReadXml(config, "背景图来源", "title"))
         f.RadioBztp.PerformClick()
         f.RadioQbcj.PerformClick()
         f.RadioDccz.PerformClick()
+        f.RadioXwbms.PerformClick()   '纯文本, then 多媒体 again in a new window
+        f.RadioDmtms.PerformClick()
+        Assert.True(Pump(Function() MeNet.TreeView1.Enabled, 10))
+        Assert.True(MeGame.Visible AndAlso MeGame.rnuScbjt.Enabled)
         f.Close()
         Assert.Equal("全部词句", ReadXml(config, "词库范围", "title"))
     End Sub
@@ -77,11 +88,17 @@ Public Class ShowTests
     Public Sub ContextMenuCollectsTheWordAndSetsTheWallpaper()
         Dim wall As String = Path.Combine(Directory.GetCurrentDirectory, "pic", "desktop.bmp")
         Dim found As Object = Registry.GetValue("HKEY_CURRENT_USER\Control Panel\Desktop", "Wallpaper", Nothing)
-        Using k As RegistryKey = Registry.CurrentUser.CreateSubKey("Control Panel\Desktop")
-            k.SetValue("Wallpaper", wall)
-        End Using
         Try
             PickNode("叠字\AABB")
+            Using k As RegistryKey = Registry.CurrentUser.CreateSubKey("Control Panel\Desktop")
+                k.SetValue("Wallpaper", wall & ".none.bmp")   'a wallpaper file that is gone
+            End Using
+            ClickRow(GridWords().FindIndex(Function(w) w <> "堂堂正正"))
+            MeGame.rnuSccj.PerformClick()
+            Assert.Equal("设置出错!", MeNet.mnuText.Text)
+            Using k As RegistryKey = Registry.CurrentUser.CreateSubKey("Control Panel\Desktop")
+                k.SetValue("Wallpaper", wall)
+            End Using
             ClickRow(GridWords().IndexOf("堂堂正正"))
             Assert.True(MeGame.rnuSccj.Enabled AndAlso MeGame.rnuBjzm.Enabled)
             MeGame.rnuSccj.PerformClick()
