@@ -250,9 +250,9 @@ Public Class FormGame
                 yxjf = 9
         End Select
     End Sub
-    Private Sub RMenu2_Click(sender As Object, e As EventArgs) Handles rnuBjzm.Click
+    Private Sub rnuBjzm_Click(sender As Object, e As EventArgs) Handles rnuBjzm.Click
         '******************************
-        '名称：RMenu2_Click
+        '名称：rnuBjzm_Click
         '功能：把当前的背景图片保存然后 设置成桌面
         '参数：
         '全局：

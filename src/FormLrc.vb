@@ -71,7 +71,7 @@ Public Class FormLrc
     Dim X1, Y1 As Integer
     Dim yn As Boolean
     Dim timerJs As Integer
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormLrc_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' 60 ms lets music mode follow lyric changes closely, and only a changed line is redrawn.
         If CxFs = "音乐词展" Then
             Timer1.Interval = 60
@@ -84,7 +84,7 @@ Public Class FormLrc
         Timer1.Enabled = True
     End Sub
 
-    Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub FormLrc_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         '#########鼠标点击
         If showText <> Nothing Then
             If CxFs = "词展" Then

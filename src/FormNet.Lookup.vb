@@ -427,7 +427,7 @@ Partial Public Class FormNet
     ''' <summary>
     ''' Synonyms for the selected word, only available in DMT mode.
     ''' </summary>
-    Private Sub labelJyc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelJy.Click
+    Private Sub LabelJy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelJy.Click
         If DmtmsYN <> "DMT" Then
             mnuText.Text = "文本模式下不能使用！"
             Exit Sub
@@ -540,7 +540,7 @@ Partial Public Class FormNet
     ''' <summary>
     ''' Antonyms for the selected word, only available in DMT mode.
     ''' </summary>
-    Private Sub labelFyc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelFy.Click
+    Private Sub LabelFy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelFy.Click
         If DmtmsYN <> "DMT" Then
             mnuText.Text = "文本模式下不能使用！"
             Exit Sub
@@ -585,7 +585,7 @@ Partial Public Class FormNet
             Dim cmdt As String
             y = DataGridView1.CurrentCell.RowIndex
             x = DataGridView1.CurrentCell.ColumnIndex
-            ' Here y is the grid row and x the column, the reverse of labelJyc_Click. The index is
+            ' Here y is the grid row and x the column, the reverse of LabelJy_Click. The index is
             ' still row*2+column.
             zf = WordInfor(y + x, 8)
             z = WordInfor(y + x, 9)
@@ -635,7 +635,7 @@ Partial Public Class FormNet
     ''' Opens the online dictionary page for Word.cm. It needs a word, registration and a working
     ''' network.
     ''' </summary>
-    Private Sub LabelWj_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelWj.Click
+    Private Sub LabelWj_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelWj.Click
         If Word.cm = vbNullString Or Word.cm = "" Then
             Exit Sub
         End If

@@ -152,7 +152,7 @@ Partial Public Class FormNet
         If RadYk.Checked = True Then LabelGxjg.Enabled = False
     End Sub
 
-    Private Sub mnuBjxz_Click(sender As System.Object, e As System.EventArgs) Handles mnuCqbj.Click
+    Private Sub mnuCqbj_Click(sender As System.Object, e As System.EventArgs) Handles mnuCqbj.Click
         ' A String compared with Nothing by "=" also matches "", so an empty word leaves here too.
         If Word.cm = Nothing Then Exit Sub
         Dim SeekKey As String

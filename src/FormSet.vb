@@ -148,7 +148,7 @@ Public Class FormSet
         bolOk = ModFunction.ModifyXml(Sub_Main.DirPath + "data\config.xml", "是否多媒体", "title", DmtmsYN)
         If ImgPathList.Count < 10 Then
             CxFs = "开始"
-            url = "http://www.wordsite.example/telvivik/cst/imgb.htm"
+            url = MYNET & "telvivik/cst/imgb.htm"
             Try
                 ' A navigation error is swallowed so the rest of the mode switch still runs.
                 MeImg.WebBrowser1.Navigate(url)      '利用自己网站搜索词相关照片
@@ -166,7 +166,7 @@ Public Class FormSet
         MeNet.Left = 0
         ' Puts the game window directly to the right of MeNet.
         MeGame.Left = MeNet.Width
-        Myurl = "http://www.wordsite.example/telvivik/main3.htm"
+        Myurl = MYNET & "telvivik/main3.htm"
         MeGame.WebBrowser1.Navigate(Myurl)
         MeGame.WebBrowser1.Visible = True    '显示浏览器一格里面有原页面
         Cursor = Cursors.Arrow

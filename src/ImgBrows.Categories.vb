@@ -900,11 +900,7 @@ Partial Public Class ImgBrows
         GetPicPage(KeyA, KeyQ)
     End Sub
 
-    ''' <summary>
-    ''' This handler is bound through Handles to the menu item named mnjJgcx, so that item has to
-    ''' keep its name for the binding to stay. The key pattern matches the rest of the mnuJg group.
-    ''' </summary>
-    Private Sub mnjJgcx_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnjJgcx.Click
+    Private Sub mnuJgcx_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuJgcx.Click
         Dim KeyA, KeyQ As String
         If mnuBjQj.Text = "背景" Then
             If mnuDtJt.Text = "动态" Then

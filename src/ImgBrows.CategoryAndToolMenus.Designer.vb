@@ -33,7 +33,7 @@ Partial Class ImgBrows
     Friend WithEvents mnuQdqp As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuQdxl As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuJgjh As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents mnjJgcx As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuJgcx As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuJgqx As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuWjjj As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuTafh As System.Windows.Forms.ToolStripMenuItem

@@ -81,7 +81,7 @@ Partial Class ImgBrows
         Me.mnuJgsl = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuJghh = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuJgjh = New System.Windows.Forms.ToolStripMenuItem()
-        Me.mnjJgcx = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuJgcx = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuJgdd = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuJgdg = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuJgqx = New System.Windows.Forms.ToolStripMenuItem()
@@ -594,7 +594,7 @@ Partial Class ImgBrows
         '
         'mnuJg
         '
-        Me.mnuJg.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuJgtk, Me.mnuJgyy, Me.mnuJgsl, Me.mnuJghh, Me.mnuJgjh, Me.mnjJgcx, Me.mnuJgdd, Me.mnuJgdg, Me.mnuJgqx})
+        Me.mnuJg.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuJgtk, Me.mnuJgyy, Me.mnuJgsl, Me.mnuJghh, Me.mnuJgjh, Me.mnuJgcx, Me.mnuJgdd, Me.mnuJgdg, Me.mnuJgqx})
         Me.mnuJg.Name = "mnuJg"
         Me.mnuJg.Padding = New System.Windows.Forms.Padding(1, 0, 1, 0)
         Me.mnuJg.Size = New System.Drawing.Size(38, 25)
@@ -630,11 +630,11 @@ Partial Class ImgBrows
         Me.mnuJgjh.Size = New System.Drawing.Size(100, 22)
         Me.mnuJgjh.Text = "江河"
         '
-        'mnjJgcx
+        'mnuJgcx
         '
-        Me.mnjJgcx.Name = "mnjJgcx"
-        Me.mnjJgcx.Size = New System.Drawing.Size(100, 22)
-        Me.mnjJgcx.Text = "城乡"
+        Me.mnuJgcx.Name = "mnuJgcx"
+        Me.mnuJgcx.Size = New System.Drawing.Size(100, 22)
+        Me.mnuJgcx.Text = "城乡"
         '
         'mnuJgdd
         '

@@ -1,8 +1,6 @@
 Imports System.Windows.Forms
 Imports System.Drawing
 Imports System.IO
-Imports telvivik.ImgRead
-Imports telvivik.DataBase
 Imports System.Web.HttpUtility
 Partial Public Class ImgBrows
     Inherits System.Windows.Forms.Form

@@ -256,7 +256,7 @@ Module ModFunction
     ''' <summary>
     ''' 子串第 n 次出现的位置（从 1 起），不足 n 次返回 0
     ''' </summary>
-    Public Function SonIndexMonth(ByVal s As String, ByVal subStr As String, ByVal n As Integer) As Integer
+    Public Function NthSonIndex(ByVal s As String, ByVal subStr As String, ByVal n As Integer) As Integer
         Dim p As Integer = 0
         For i As Integer = 1 To n
             p = InStr(p + 1, s, subStr)

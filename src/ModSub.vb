@@ -1744,8 +1744,8 @@ Module ModSub
             If flag Then
                 Try
                     For i1 As Int16 = 1 To cds
-                        inStr1 = SonIndexMonth(str, "[", i1)
-                        inStr2 = SonIndexMonth(str, "]", i1)
+                        inStr1 = NthSonIndex(str, "[", i1)
+                        inStr2 = NthSonIndex(str, "]", i1)
                         If inStr2 > inStr1 Then
                             Dim stStr As String = Mid(str, inStr1 + 1, inStr2 - inStr1 - 1)
                             If InStr(stStr, ":") > 0 Then

@@ -195,7 +195,7 @@ Module Sub_Main
         End If
         If NetLinkYN = True Then
             netLib = DirPath & "AxInterop.WMPLib.dll"
-            netLnk = "http://www.wordsite.example/telvivik/AxInterop.WMPLib.dll"
+            netLnk = MYNET & "telvivik/AxInterop.WMPLib.dll"
             If Not File.Exists(netLib) Then
                 Try
                     Call DownFile(netLnk, netLib)
@@ -204,7 +204,7 @@ Module Sub_Main
                 End Try
             End If
             netLib = DirPath & "Interop.MSXML2.dll"
-            netLnk = "http://www.wordsite.example/telvivik/Interop.MSXML2.dll"
+            netLnk = MYNET & "telvivik/Interop.MSXML2.dll"
             If Not File.Exists(netLib) Then
                 Try
                     Call DownFile(netLnk, netLib)
@@ -212,7 +212,7 @@ Module Sub_Main
                 End Try
             End If
             netLib = DirPath & "telvivikGx.exe"
-            netLnk = "http://www.wordsite.example/telvivik/telvivikGx.exe"
+            netLnk = MYNET & "telvivik/telvivikGx.exe"
             If File.Exists(netLib) Then
                 Dim fi As New FileInfo(netLib)
                 If fi.Length < 51508 Then
