@@ -1546,8 +1546,7 @@ GameDraw:
                     ' minutes, seconds and milliseconds shown are scored once.
                     If ForeLockYN Then
                         Dim nTime As Date = Now
-                        Dim gd As New TimeSpan
-                        gd = nTime.Subtract(startTime)
+                        Dim gd As TimeSpan = nTime.Subtract(startTime)
                         cyTemp = gd.Minutes
                         pyTemp = gd.Seconds
                         zjTemp = gd.Milliseconds

@@ -24,7 +24,6 @@ Partial Public Class FormNet
         oExcel = New Microsoft.Office.Interop.Excel.ApplicationClass
         oExcel.Visible = True
         oBook = oExcel.Workbooks.Open("E:\第二编程项目\telvivik-.Net3.0\数据库\原始数据文件\英语总单词库.xls")
-        oSheet = New Microsoft.Office.Interop.Excel.WorksheetClass
         oSheet = oBook.Sheets(1)
         With oSheet
             i = .UsedRange.Rows.Count

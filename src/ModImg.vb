@@ -1244,8 +1244,6 @@ nextmp:
     Friend Function getImgUrl(ByVal url As String) As String
         ' Returns the first image URL on the page that passes the same filter as the search, or
         ' Nothing, also when the page cannot be read.
-        Dim strimgUrl As String
-        Dim jsu As Integer
         Dim html As String = ReadWebCode(url)
         If html Is Nothing Then Return Nothing
         Dim webXx As Integer
@@ -1265,10 +1263,8 @@ nextmp:
                 If webXx < 1 Then urlLb.Add(hdrl) : i = i + 13
             End If
         Next
-        jsu = urlLb.Count
-        If jsu > 0 Then
-            strimgUrl = urlLb(0)
-            Return strimgUrl
+        If urlLb.Count > 0 Then
+            Return urlLb(0)
         Else
             Return Nothing
         End If

@@ -1028,9 +1028,7 @@ Module ModSub
     ''' <remarks></remarks>
     Friend Function NetLinked() As Boolean
         Dim strWebPath As String = "http://www.baidu.com"
-        Dim intret As Integer
-        intret = InternetCheckConnection(strWebPath, 1, 0)
-        Return intret
+        Return InternetCheckConnection(strWebPath, 1, 0)
     End Function
     Friend Sub DrawSpaceGrid(ByVal shrLineNum As Integer, ByVal blnFull As Boolean)
         If shrLineNum < 30 Then shrLineNum = 30

@@ -74,10 +74,6 @@ Namespace Global.Microsoft.Office.Interop.Excel
         End Property
     End Class
 
-    Public Class WorksheetClass
-        Inherits Worksheet
-    End Class
-
     ''' <summary>One cell of a sheet, or (as UsedRange) the sheet's used rows.</summary>
     Public Class Range
         Private ReadOnly sheet As Worksheet
