@@ -1785,9 +1785,13 @@ LaLa2:
             ' The way out of the loop. Once DmtmsYN is not "DMT", or the window is closed, the thread
             ' ends and nothing more is painted.
             If DmtmsYN = "DMT" AndAlso Not IsDisposed Then
-                Using g As Graphics = displayObj.CreateGraphics()
-                    myBuffer.Render(g)
-                End Using
+                Try
+                    Using g As Graphics = displayObj.CreateGraphics()
+                        myBuffer.Render(g)
+                    End Using
+                Catch ex As ObjectDisposedException
+                    Exit Sub
+                End Try
             Else
                 Exit Sub
             End If

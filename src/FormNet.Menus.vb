@@ -216,6 +216,7 @@ Partial Public Class FormNet
         If dr <> 6 Then Return
         ' DirPath must end with a backslash. With ID 42 this gives DirPath & "image\42.tif".
         Dim Filename As String = DirPath & "image\" & Word.ID.ToString & ".tif"
+        If CxFs = "英语" Then Filename = DirPath & "image\" & Word.cm.Replace("+", "").Replace("(", "").Replace(")", "") & ".tif"
         If File.Exists(Filename) Then
             Try
                 File.Delete(Filename)

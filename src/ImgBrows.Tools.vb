@@ -659,7 +659,8 @@ Partial Public Class ImgBrows
                 ' InStr finds the 】 of the label, and +2 skips "】:". For example, "词目】:cat" has 】
                 ' at position 3, so Mid starts at 5 and gives "cat".
                 strTmpMe = Mid(strTmpMe, InStr(strTmpMe, "】:") + 2)
-                Word.cm = strTmpMe.TrimEnd(ControlChars.Cr, ControlChars.Lf)
+                ' The headword itself stays: an English word's scene is saved, deleted and looked up under it.
+                Word.cm = Word.cm.Replace(vbLf, "")
                 strTmpMe = strarr(2)
                 strTmpMe = Mid(strTmpMe, InStr(strTmpMe, "】:") + 2)
                 strTmpMe = strTmpMe.TrimEnd(ControlChars.Cr, ControlChars.Lf)

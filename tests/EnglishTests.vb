@@ -62,7 +62,7 @@ Public Class EnglishTests
         MeImg.mnuJs.PerformClick()
         MeImg.TextBox1.Text = MeImg.TextBox1.Text.Replace("【词目】:care+less", "【词目】:care+lessly")
         WhileModal(Sub() MeImg.ButtonWc.PerformClick(), Sub(f) f.Close())
-        Assert.Equal("care+lessly", Word.cm)
+        Assert.Equal("care+less", Word.cm)   'the headword stays, the name the word's scene is kept under
         Assert.Equal("粗心的；不小心的", Word.cy)   'no line break left at a field's end
         MeImg.mnuJs.PerformClick()
         MeImg.TextBox1.Text = MeImg.TextBox1.Text.Replace("【例句】", "")

@@ -46,6 +46,26 @@ Public Class MediaTests
         Assert.Equal("安居乐业", Word.cm)
         Assert.Equal(1024, BackImg.Width)   'the picture taken above, read back from the scene
         Assert.Equal("张三&李四", Word.userName)
+        PickNode("英语\词汇\综合单词\全部")
+        Search("happy")
+        ClickRow(0)
+        WhileModal(Sub() MeNet.mnuCqbj.PerformClick(), Sub(f) f.Close())
+        Dim picture As String = Path.Combine(Directory.GetCurrentDirectory, "myImage", "背景.png")
+        Call New Bitmap(64, 64).Save(picture)
+        WhileModal(Sub() MeImg.mnuBjt.PerformClick(), Sub(f) OpenAs(f, picture))   '其它图 → 本机图
+        MeImg.mnuJs.PerformClick()
+        MeImg.TextBox1.Text = MeImg.TextBox1.Text.Replace("【词目】:happy", "【词目】:glad")
+        WhileModal(Sub() MeImg.ButtonWc.PerformClick(), Sub(f) f.Close())
+        WhileModal(Sub() MeImg.mnuPzgx.PerformClick(), Sub(f) f.Close())   '保存 after a 词目 edit
+        Assert.True(File.Exists(DirPath & "image/happy.tif"))   'under the name the word looks it up by
+        MeImg.Close()
+        ClickRow(0)
+        Assert.Equal(DirPath & "tempImg\happy.png", BackImgBdPath)   'the English word's scene comes back with it
+        WhileModal(Sub() MeNet.mnuDele.PerformClick(), Sub(f) f.Controls.OfType(Of Button).First.PerformClick())
+        Assert.False(File.Exists(DirPath & "image/happy.tif"))
+        Assert.True(File.Exists(tif))   'and the Chinese word's scene stays
+        PickNode("音码\A")
+        ClickRow(0)
         WhileModal(Sub() MeNet.mnuDele.PerformClick(), Sub(f) f.Controls.OfType(Of Button).First.PerformClick())   '删除当前配置: 是
         Assert.False(File.Exists(tif))
     End Sub
